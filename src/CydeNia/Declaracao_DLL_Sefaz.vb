@@ -1,0 +1,46 @@
+Namespace CydeNia
+Module Declaracao_DLL_Sefaz
+
+    ''' <summary>
+    ''' This file is bound to the same DLL path and signatures as the Kryptus, Elgin and Homologacao
+    ''' modules. The file installed at that path decides which implementation answers. All calls are
+    ''' Cdecl, and each returns an IntPtr that the caller turns into a string.
+    ''' </summary>
+    <Runtime.InteropServices.DllImport("C:\SAT\SAT.dll", EntryPoint:="ConsultarSAT", CallingConvention:=Runtime.InteropServices.CallingConvention.Cdecl)>
+    Public Function ConsultarSAT(ByVal nSessionRandom As Integer) As IntPtr
+    End Function
+
+    <Runtime.InteropServices.DllImport("C:\SAT\SAT.dll", EntryPoint:="EnviarDadosVenda", CallingConvention:=Runtime.InteropServices.CallingConvention.Cdecl)>
+    Public Function EnviarDadosVenda(ByVal numeroSessao As Integer, ByVal codigoDeAtivacao As String, ByVal dadosVenda As String) As IntPtr
+    End Function
+    ''' <summary>
+    ''' Strings go out with default ANSI marshalling.
+    ''' </summary>
+    <Runtime.InteropServices.DllImport("C:\SAT\SAT.dll", EntryPoint:="CancelarUltimaVenda", CallingConvention:=Runtime.InteropServices.CallingConvention.Cdecl)>
+    Public Function CancelarUltimaVenda(ByVal numeroSessao As Integer, ByVal codigoDeAtivacao As String, ByVal Chave As String, ByVal dadosCancelamento As String) As IntPtr
+    End Function
+
+    <Runtime.InteropServices.DllImport("C:\SAT\SAT.dll", EntryPoint:="ConsultarStatusOperacional", CallingConvention:=Runtime.InteropServices.CallingConvention.Cdecl)> _
+    Public Function ConsultarStatusOperacional(ByVal sessao As Integer, ByVal cod As String) As IntPtr
+    End Function
+    ''' <summary>
+    ''' Because these names are declared in several modules, callers must qualify them with this
+    ''' module's name to compile.
+    ''' </summary>
+    <Runtime.InteropServices.DllImport("C:\SAT\SAT.dll", EntryPoint:="ConsultarNumeroSessao", CallingConvention:=Runtime.InteropServices.CallingConvention.Cdecl)> _
+    Public Function ConsultarNumeroSessao(ByVal sessao As Integer, ByVal cod As String, ByVal sessao_a_ser_consultada As Integer) As IntPtr
+    End Function
+    <Runtime.InteropServices.DllImport("C:\SAT\SAT.dll", EntryPoint:="ComunicarCertificadoICPBRASIL", CallingConvention:=Runtime.InteropServices.CallingConvention.Cdecl)> _
+    Public Function ComunicarCertificadoICPBRASIL(ByVal sessao As Integer, ByVal cod As String, ByVal csr As String) As IntPtr
+    End Function
+    <Runtime.InteropServices.DllImport("C:\SAT\SAT.dll", EntryPoint:="ConfigurarInterfaceDeRede", CallingConvention:=Runtime.InteropServices.CallingConvention.Cdecl)> _
+    Public Function ConfigurarInterfaceDeRede(ByVal sessao As Integer, ByVal cod As String, ByVal xmlConfig As String) As IntPtr
+    End Function
+    <Runtime.InteropServices.DllImport("C:\SAT\SAT.dll", EntryPoint:="ExtrairLogs", CallingConvention:=Runtime.InteropServices.CallingConvention.Cdecl)> _
+    Public Function ExtrairLogs(ByVal sessao As Integer, ByVal cod_ativacao As String) As IntPtr
+    End Function
+
+
+End Module
+
+End Namespace

@@ -1,0 +1,157 @@
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Xml
+Imports System.Xml.XPath
+Imports System.Xml.Linq
+Imports Ionic.Zip 'Arquivo ZIP
+Imports System.Runtime.InteropServices
+Imports System.Drawing.Printing
+Namespace Sat_BelsaRia
+Module Salvar_Xml_Cancelamento
+    Dim con_xmlRetorn As SqlConnection
+    Dim adpt_xmlRetorn As SqlDataAdapter
+    Dim tabela_xmlRetorn As DataTable
+    Dim Cmd_xmlRetorn As SqlCommand
+    Dim dr_xmlRetorn As SqlDataReader
+    Dim incluindo_xmlRetorn As Boolean
+    Dim strCmdSalvar_xmlRetorn As String
+    ''' <summary>
+    ''' Built once, when the module is first used. Later changes to the server or login settings are
+    ''' not seen until the application restarts.
+    ''' </summary>
+    Dim strCon_xmlRetorn As String = "server = " & My.Settings.Sat_Local_Servidor & ";" &
+        "database = " & My.Settings.Sat_Nome_Banco & "; uid = " & My.Settings.Sat_Usuario_Banco &
+        "; pwd = " & My.Settings.Sat_Senha_Banco & ""
+    Dim verificaoSenha_xmlRetorn As String
+
+    ''' <summary>
+    ''' Stores one cancellation receipt. Returns True only after a row is inserted. False means
+    ''' either the key was already saved or the insert failed, and the caller cannot tell which.
+    ''' </summary>
+    Function Salvar_Cancelamento_XML(codigoVenda, RetornoSat, Data_Venda, Hora_Venda)
+
+        Dim Date_Hoje As Date = Now()
+        Dim DataAtualiza As String = Date_Hoje.ToString("yyyy-MM-dd")
+        Dim QrCold As String = ""
+        Dim ValorVlTroco As String = "0"
+        Dim valorBruto As String = 0
+        Dim SubTotal As Double
+
+        Dim arrProdutos As New ArrayList
+        Dim chaveAcesso As String = ""
+        Dim temp As String
+        Dim Data_Emi As String
+        Dim Hora_Emi As Integer
+
+        ' Bad XML, or a missing dEmi, hEmi, nCFe, vCFe or assinaturaQRCODE node, throws here,
+        ' outside the Try, and reaches the caller.
+        Dim xelem As XElement = System.Xml.Linq.XElement.Parse(RetornoSat)
+        temp = xelem.ToString
+
+        Dim navegador As XPath.XPathNavigator = xelem.CreateNavigator
+
+        Dim objectsRetVendaCanc As XPath.XPathNavigator = navegador.SelectSingleNode("/CFeCanc/infCFe")
+        Data_Emi = navegador.SelectSingleNode("//dEmi").ToString
+        ' hEmi is converted to Integer, so a leading zero is lost: "093005" becomes 93005 and
+        ' later formats as "9:30:05".
+        Hora_Emi = navegador.SelectSingleNode("//hEmi").ToString
+        chaveAcesso = navegador.SelectSingleNode("//nCFe").ToString
+        valorBruto = navegador.SelectSingleNode("//vCFe").ToString
+        QrCold = navegador.SelectSingleNode("//assinaturaQRCODE").ToString
+
+
+        ' This fixed file is overwritten on every call, and its folder must already exist. The Id
+        ' attribute is read back from this copy.
+        Dim objWrite As New StreamWriter("C:\Taltedex_\Sat\Xml\SatVerDadosCancel.xml")
+        objWrite.WriteLine(temp)
+        objWrite.Close()
+
+
+        Dim xmlDoc As XmlDocument
+        xmlDoc = New XmlDocument()
+        xmlDoc.Load("C:\Taltedex_\Sat\Xml\SatVerDadosCancel.xml")
+
+        ' Stays empty when no infCFe node has an Id, and the empty key is then checked and
+        ' inserted as it is.
+        Dim chave As String = ""
+        For Each row As XmlNode In xmlDoc.SelectNodes("CFeCanc")
+            '//lista os documentos
+            For Each NewRow As XmlNode In xmlDoc.SelectNodes("/CFeCanc/infCFe")
+                ' lista novo curso  
+                chave = NewRow.Attributes("Id").Value
+            Next
+        Next
+
+        ' CDbl uses the current culture, so swapping the dot for a comma relies on a comma decimal
+        ' separator. ValorVlTroco is always 0, so SubTotal equals vCFe.
+        valorBruto = Replace(valorBruto, ".", ",")
+        SubTotal = CDbl(valorBruto) + CDbl(ValorVlTroco)
+        Dim StatusRetorno As String = "Confirmada"
+        Dim chaveAux As String = chave
+        Dim verificaXml As Boolean = Consultar_Xml_Cancel(chaveAux)
+        If verificaXml = True Then
+            Return False
+        End If
+        ' Must run before the parameters are built, because they read Codigo_Id_Unico.
+        gerar_Id_Unica("tblCancelamentoSatXml")
+        Dim DataHoraCompleta As String = ""
+        Dim DataData As String = ""
+        ' Only whether Data_Venda is empty matters. When it is set, the date and time come from
+        ' dEmi (yyyyMMdd) and hEmi instead of now.
+        If Data_Venda = "" Then
+            DataHoraCompleta = DataHoraAtualizacao
+            DataData = DataAtualiza
+        Else
+            Dim AnoCupom As String = Data_Emi.Substring(0, 4)
+            Dim MesCupom As String = Data_Emi.Substring(4, 2)
+            Dim DiaCupom As String = Data_Emi.Substring(6, 2)
+            DataHoraCompleta = AnoCupom & MesCupom & DiaCupom & " " & Hora_Emi.ToString("##:##:##")
+            DataData = AnoCupom & "-" & MesCupom & "-" & DiaCupom
+        End If
+        If codigoVenda = "" Then
+            codigoVenda = "000"
+        End If
+        'Registrar Historio se Inserido da DB--->
+        strCmdSalvar_xmlRetorn = ("INSERT INTO tblCancelamentoSatXml (A.NumeroExtrato, A.ChaveConsulta, A.ValorCupom,
+        A.XmlRetorno, A.Situacao, A.DataConfirmacao, A.CodigoVenda, A.QrCold,CpfCnpj,A.IdUnica, A.NomePc,
+        A.DataHoraAtualizacao) 
+        values (@NumeroExtrato, @ChaveConsulta, @ValorCupom, 
+        @XmlRetorno, @Situacao, @DataConfirmacao, @CodigoVenda,
+        @QrCold, @CpfCnpj, @IdUnica, @NomePc,
+        @DataHoraAtualizacao)")
+
+
+        'Salva Xml
+        con_xmlRetorn = New SqlConnection(strCon_xmlRetorn)
+        Cmd_xmlRetorn = New SqlCommand(strCmdSalvar_xmlRetorn, con_xmlRetorn)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@NumeroExtrato", chaveAcesso)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@ChaveConsulta", chaveAux)
+        ' SubTotal becomes text in the current culture, then the comma becomes a dot, e.g. 12,5
+        ' becomes "12.5".
+        Cmd_xmlRetorn.Parameters.AddWithValue("@ValorCupom", Replace(SubTotal, ",", "."))
+        Cmd_xmlRetorn.Parameters.AddWithValue("@XmlRetorno", temp)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@Situacao", StatusRetorno)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@DataConfirmacao", DataData)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@CodigoVenda", codigoVenda & "")
+        Cmd_xmlRetorn.Parameters.AddWithValue("@QrCold", QrCold)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@CpfCnpj", "")
+        Cmd_xmlRetorn.Parameters.AddWithValue("@IdUnica", Codigo_Id_Unico & "")
+        Cmd_xmlRetorn.Parameters.AddWithValue("@NomePc", IncluirNomePc & "")
+        Cmd_xmlRetorn.Parameters.AddWithValue("@DataHoraAtualizacao", DataHoraCompleta)
+        Try
+            con_xmlRetorn.Open()
+            Cmd_xmlRetorn.ExecuteNonQuery()
+            Return True
+
+        Catch ex As Exception
+            ' Any insert error stops the application through Form1.pararApp.
+            Ultima_Fala_Sat("Falha ao Ler_Lote_XML.", "FormXMLSatPendente") : Form1.pararApp()
+            Return False
+        Finally
+            con_xmlRetorn.Dispose() : con_xmlRetorn.Dispose()
+        End Try
+
+    End Function
+
+End Module
+End Namespace
