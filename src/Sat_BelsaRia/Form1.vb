@@ -131,6 +131,7 @@ Public Class Form1
     <SecurityPermission(SecurityAction.LinkDemand, Flags:=SecurityPermissionFlag.UnmanagedCode)>
     <SecurityPermission(SecurityAction.Demand, Flags:=SecurityPermissionFlag.UnmanagedCode)>
     Public Shared Sub Restart()
+        Application.Restart()
     End Sub
 
     Public Sub reiniciaraplicativo()

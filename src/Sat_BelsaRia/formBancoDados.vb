@@ -374,7 +374,7 @@ update tblConfiguracaoSat set  Definicao = @Definicao where Descricao = @Nomecon
     End Sub
 
     Private Sub btnReiniciar_Click(sender As Object, e As EventArgs) Handles btnReiniciar.Click
-
+        Form1.Restart()
     End Sub
 
     Private Sub btnSairSistema_Click(sender As Object, e As EventArgs) Handles btnSairSistema.Click
