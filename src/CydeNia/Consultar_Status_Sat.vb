@@ -30,12 +30,19 @@ Module Consultar_Status_Sat
     End Sub
 
     ''' <summary>
-    ''' O SAT responde em UTF-8 e PtrToStringAnsi lê os bytes na página ANSI do sistema; os bytes
-    ''' voltam pela mesma página e são lidos como UTF-8, assim "operação" chega inteiro.
+    ''' O SAT responde em UTF-8 e PtrToStringAnsi pode ter lido cada byte como um caractere ANSI
+    ''' (Windows): os bytes voltam pela mesma página e são lidos como UTF-8, assim "operação" chega
+    ''' inteiro. Um texto que já veio certo (Mono lê UTF-8) não forma UTF-8 válido e fica como está.
     ''' </summary>
     Public Function UTF8_Decode(texto As String) As String
         If texto Is Nothing Then Return texto
-        Return Encoding.UTF8.GetString(Encoding.Default.GetBytes(texto))
+        Try
+            Dim paginaAnsi As Integer = If(texto.Any(Function(c) AscW(c) > 255), 1252, 28591)
+            Dim ansi As Encoding = Encoding.GetEncoding(paginaAnsi, EncoderFallback.ExceptionFallback, DecoderFallback.ExceptionFallback)
+            Return New UTF8Encoding(False, True).GetString(ansi.GetBytes(texto))
+        Catch ex As Exception
+            Return texto
+        End Try
     End Function
 
     Public Sub Consultar_Situacao_sat()

@@ -1,0 +1,103 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+
+''' <summary>
+''' O que os testes compartilham: as configurações do programa apontadas para os substitutos
+''' (banco, SAT, caminhos) que o comando de testes do README inicia, o banco e as caixas de
+''' mensagem, que um temporizador fecha como um usuário faria.
+''' </summary>
+Friend Module Apoio
+
+    Private configurado As Boolean
+
+    Public ReadOnly Property Config As Global.My.MySettings
+        Get
+            Return Global.My.MySettings.Default
+        End Get
+    End Property
+
+    Public ReadOnly Property Telas As Global.My.MyProject.MyForms
+        Get
+            Return Global.My.MyProject.Forms
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Os módulos do programa montam a conexão uma vez só; por isso todos os testes usam o
+    ''' mesmo banco, configurado antes do primeiro uso.
+    ''' </summary>
+    Public Sub Configurar()
+        If configurado Then Return
+        configurado = True
+        Config.Sat_Local_Servidor = Environment.GetEnvironmentVariable("SAT_SQL_SERVIDOR")
+        Config.Sat_Nome_Banco = Environment.GetEnvironmentVariable("SAT_SQL_BANCO")
+        Config.Sat_Usuario_Banco = Environment.GetEnvironmentVariable("SAT_SQL_USUARIO")
+        Config.Sat_Senha_Banco = Environment.GetEnvironmentVariable("SAT_SQL_SENHA")
+        Config.Sat_nomePc = Environment.MachineName
+        Config.Save()
+    End Sub
+
+    Public Function Conexao() As String
+        Return "server = " & Config.Sat_Local_Servidor & ";database = " & Config.Sat_Nome_Banco & "; uid = " & Config.Sat_Usuario_Banco & "; pwd = " & Config.Sat_Senha_Banco
+    End Function
+
+    Public Function Executar(sql As String, ParamArray valores() As Object) As Integer
+        Using con As New SqlConnection(Conexao()), cmd As New SqlCommand(sql, con)
+            For i As Integer = 0 To valores.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, valores(i))
+            Next
+            con.Open()
+            Return cmd.ExecuteNonQuery()
+        End Using
+    End Function
+
+    Public Function Consultar(sql As String, ParamArray valores() As Object) As DataTable
+        Using con As New SqlConnection(Conexao()), cmd As New SqlCommand(sql, con)
+            For i As Integer = 0 To valores.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, valores(i))
+            Next
+            Dim tabela As New DataTable
+            con.Open()
+            tabela.Load(cmd.ExecuteReader())
+            Return tabela
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Roda a ação fechando cada caixa de mensagem que ela abrir (botão padrão, como um usuário)
+    ''' e devolve o texto das caixas, em ordem.
+    ''' </summary>
+    Public Function FecharCaixas(acao As Action) As List(Of String)
+        Dim vistas As New List(Of String)
+        Dim relogio As New Timer With {.Interval = 100}
+        AddHandler relogio.Tick,
+            Sub()
+                For Each tela As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If tela.GetType().Name = "MessageBoxForm" AndAlso tela.Visible Then
+                        Dim campo = tela.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                        vistas.Add(CStr(campo?.GetValue(tela)))
+                        tela.DialogResult = DialogResult.OK
+                        tela.Close()
+                    End If
+                Next
+            End Sub
+        relogio.Start()
+        Try
+            acao()
+        Finally
+            relogio.Stop()
+            relogio.Dispose()
+        End Try
+        Return vistas
+    End Function
+
+    ''' <summary>Deixa a fila de mensagens andar um pouco, como o tempo passa para o usuário.</summary>
+    Public Sub Esperar(milissegundos As Integer)
+        Dim fim = Now.AddMilliseconds(milissegundos)
+        While Now < fim
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
+End Module
