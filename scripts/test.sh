@@ -17,5 +17,5 @@ LANG=pt_BR.UTF-8 LD_PRELOAD="$WINPATHS" mono "$runner" Tests.dll -noshadow "$@" 
 resultado=${PIPESTATUS[0]}
 parar_substitutos
 sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/Tests: \1 total, \2 errors, \3 failed, \4 skipped/p' "$pasta/xunit.log" |
-  awk '{ print; split($0, n, /[ ,]+/); printf "Tests: %d passed, %d failed\n", n[2] - n[4] - n[6] - n[8], n[4] + n[6] }'
+  awk '{ split($0, n, /[ ,]+/); printf "Tests: %d passed, %d failed\n", n[2] - n[4] - n[6] - n[8], n[4] + n[6] }'
 exit "$resultado"
