@@ -132,6 +132,8 @@ Public Class Form1
     <SecurityPermission(SecurityAction.Demand, Flags:=SecurityPermissionFlag.UnmanagedCode)>
     Public Shared Sub Restart()
         Application.Restart()
+        ' Com uma janela modal aberta (Banco de Dados) o Mono não encerra o processo antigo.
+        End
     End Sub
 
     Public Sub reiniciaraplicativo()
