@@ -8,7 +8,6 @@ Module Consultar_Status_Sat
     ''' Campo 2 da resposta do ConsultarSAT, gravado por ModuloSat.Main.
     ''' </summary>
     Public RetornoStatusSat As String = ""
-    Private ReadOnly travaFalha As New Object
 
     Private Function strCon_Sat() As String
         Return "server = " & My.Settings.Sat_Local_Servidor & ";database = " & My.Settings.Sat_Nome_Banco & "; uid = " & My.Settings.Sat_Usuario_Banco & "; pwd = " & My.Settings.Sat_Senha_Banco & ""
@@ -16,15 +15,17 @@ Module Consultar_Status_Sat
 
     ''' <summary>
     ''' Registra a ultima falha (mensagem e origem) e quando ocorreu. Também é chamada pela thread
-    ''' de busca, por isso não toca em formulário e nunca lança exceção.
+    ''' de busca, por isso não toca em formulário e nunca lança exceção. Essa thread não grava: no
+    ''' Mono um Save junto com o do relógio de Form1 (que grava a cada segundo) corrompe o
+    ''' user.config, e o relógio grava a falha logo em seguida.
     ''' </summary>
     Public Sub Ultima_Fala_Sat(mensagem, origem)
         Try
-            SyncLock travaFalha
-                My.Settings.Sat_Ultima_Falha = Convert.ToString(origem) & ": " & Convert.ToString(mensagem)
-                My.Settings.Sat_Ultima_Falha_Registrada = Now.ToString("dd/MM/yyyy HH:mm:ss")
+            My.Settings.Sat_Ultima_Falha = Convert.ToString(origem) & ": " & Convert.ToString(mensagem)
+            My.Settings.Sat_Ultima_Falha_Registrada = Now.ToString("dd/MM/yyyy HH:mm:ss")
+            If Not Threading.Thread.CurrentThread.IsBackground Then
                 My.Settings.Save()
-            End SyncLock
+            End If
         Catch ex As Exception
         End Try
     End Sub

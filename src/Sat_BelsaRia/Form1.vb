@@ -856,9 +856,9 @@ Public Class Form1
 
                 Else
 
-                    ' The value is subtracted as minutes. For example, "1440" restarts once 1440
-                    ' minutes (24 hours) have passed since load.
-                    If Now.AddMinutes(-HorasParaReiniciar) >= DataHoraInicio Then
+                    ' The value is in hours, as Banco de Dados offers it. For example, "24"
+                    ' restarts once 24 hours have passed since load.
+                    If Now.AddHours(-HorasParaReiniciar) >= DataHoraInicio Then
                         Application.Restart()
 
                     End If
