@@ -35,6 +35,7 @@ iniciar_substitutos() {
 
   local espera
   for espera in $(seq 100); do
+    kill -0 "$PID_SQL" "$PID_SMTP" 2>/dev/null || break
     (exec 3<>"/dev/tcp/127.0.0.1/$porta_sql") 2>/dev/null && (exec 3<>"/dev/tcp/127.0.0.1/$porta_smtp") 2>/dev/null && return 0
     sleep 0.2
   done
