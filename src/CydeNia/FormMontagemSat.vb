@@ -433,7 +433,7 @@ Public Class FormMontagemSat
             ' per CFe root. The Id of the last infCFe found is kept, and it is printed as the last
             ' line of the coupon.
             For Each item_2 As XmlNode In xmlrequest_2.SelectNodes("/CFe/infCFe")
-                idNumberCfeSAT = item_2.Attributes.Item("Id").Value
+                idNumberCfeSAT = item_2.Attributes("Id").Value
             Next
         Next
 
@@ -598,7 +598,7 @@ Public Class FormMontagemSat
 
         For Each ConfNodosSAT As XmlNode In xmlrequest_2.SelectNodes("CFeCanc")
             For Each item_2 As XmlNode In xmlrequest_2.SelectNodes("/CFeCanc/infCFe")
-                idNumberCfeSATcancel = item_2.Attributes.Item("Id").Value
+                idNumberCfeSATcancel = item_2.Attributes("Id").Value
             Next
         Next
 
