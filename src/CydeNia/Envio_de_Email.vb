@@ -35,9 +35,8 @@ Module Envio_de_Email
     SenhaRemetente, HostRemetente, PortaRemetente, IdentificacaoRemetente,
     EmailDestino, AssuntoEmail, NomePessoaDestinatario, MensagemEmail, AssinaturaEmail)
 
-        ' Any exception before Send falls into the outer Catch, which is empty, so the function
-        ' returns True without sending and leaves lblStatusEnvio unchanged. False comes only from
-        ' a failed Send.
+        ' Any exception before Send falls into the outer Catch and gives False without sending;
+        ' lblStatusEnvio is then left as it was.
         Try
             ' EMAIL COM ANEXO ( OPCIONAL -  NECESSÁRIO PREENCHER ANEXO1 )
             '---------------------------------------------------------------------------
@@ -89,6 +88,7 @@ Module Envio_de_Email
                 Mensagem.Dispose()
             End Try
         Catch ex As Exception
+            Return False
         End Try
         Return True
     End Function
