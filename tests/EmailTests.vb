@@ -29,6 +29,7 @@ Public Class EmailTests
                  Environment.GetEnvironmentVariable("SAT_SMTP_USUARIO"), senha, Environment.GetEnvironmentVariable("SAT_SMTP_PORTA"))
         Executar("delete from tblDadosEmpresa where CodigoEmpresa = '1'")
         Executar("insert into tblDadosEmpresa (CodigoEmpresa, RasaoSocial, CnpjEmpresa, NomeContador, EmailContador) values ('1', 'Loja Teste', '11222333000181', 'Contador', @p0)", Contador)
+        Directory.CreateDirectory(Path.GetDirectoryName(Registro))
         If File.Exists(Registro) Then File.Delete(Registro)
     End Sub
 
@@ -87,6 +88,14 @@ Public Class EmailTests
         Assert.Equal("Falha ao enviar E-mail", situacao)
         Assert.Equal(antes, Mensagens().Length)
         Assert.False(File.Exists(Registro))
+
+        ' Contador sem e-mail: o programa avisa e não manda.
+        PrepararMesPassado(Environment.GetEnvironmentVariable("SAT_SMTP_SENHA"), True)
+        Executar("update tblDadosEmpresa set EmailContador = '' where CodigoEmpresa = '1'")
+        Dim caixas = FecharCaixas(Sub() NoCiclo(Sub() consultar_Envios_Arquivo_Sat()))
+        Assert.Equal({"Ainda não foi cadastrado o email Do contador, para enviar arquivos fiscais"}, caixas)
+        Assert.Equal(antes, Mensagens().Length)
+        Assert.False(File.Exists(Registro), "contador sem e-mail")
 
         ' Nenhuma venda confirmada no mês passado: nada a mandar.
         PrepararMesPassado(Environment.GetEnvironmentVariable("SAT_SMTP_SENHA"), False)
