@@ -236,6 +236,7 @@ Public Class FormArquivoXmlSatFiscal
             Try
                 ' Failures of this step are ignored, so the export still runs.
                 VerificarSatEmitidoENaoSalvo.VerificarSatEmitidoENaoSalvoBanco(dtInicioVoip, dtFimVoip)
+                Aguarde_Em_Andamento.Finalizar_espera()
             Catch ex As Exception
 
             End Try
