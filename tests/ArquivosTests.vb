@@ -111,6 +111,8 @@ Public Class ArquivosTests
         Try
             tela.cbxSituacao.Text = "Todas"
             tela.btnProcessoCompleto.PerformClick()
+            Esperar(2500)
+            Assert.Empty(Application.OpenForms.OfType(Of FormAguarde)())
 
             Dim esperados = {"CFeCancelamento.xml", "CFePrimeiroDia.xml", "CFeUltimoDia.xml"}
             Assert.Equal(esperados, Directory.GetFiles(pasta, "*.xml").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n))
