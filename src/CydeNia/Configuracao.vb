@@ -130,6 +130,7 @@ Public Class Configuracao
     End Sub
 
     Private Sub sair()
+        Me.Close()
         Me.Dispose()
     End Sub
 

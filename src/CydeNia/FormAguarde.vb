@@ -8,6 +8,7 @@ Public Class FormAguarde
     End Sub
     Sub sair()
 
+        Me.Close()
         Me.Dispose()
     End Sub
     Sub contadoroperacao()

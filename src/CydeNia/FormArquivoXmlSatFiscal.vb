@@ -46,6 +46,7 @@ Public Class FormArquivoXmlSatFiscal
     End Sub
     Private Sub btnSair_Click(sender As Object, e As EventArgs) Handles btnSair.Click
         ' Dispose closes and releases the form, so this instance cannot be shown again.
+        Me.Close()
         Me.Dispose()
     End Sub
     Sub ChooseFolder()
@@ -611,6 +612,7 @@ Public Class FormArquivoXmlSatFiscal
 
     Private Sub FormArquivoXmlSatFiscal_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
         If e.KeyCode = Keys.Escape Then
+            Me.Close()
             Me.Dispose()
         End If
     End Sub

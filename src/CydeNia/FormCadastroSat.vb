@@ -267,6 +267,7 @@ Public Class FormCadastroSat
     End Sub
 
     Private Sub Sair()
+        Me.Close()
         Me.Dispose()
     End Sub
 

@@ -13,6 +13,7 @@ Public Class ResultadoMensagem
         ' dialog is in use.
         contar = "Nao"
         formBancoDados.ShowDialog()
+        Me.Close()
         Me.Dispose()
 
     End Sub
@@ -38,6 +39,7 @@ Public Class ResultadoMensagem
     End Sub
 
     Private Sub sair()
+        Me.Close()
         Me.Dispose()
     End Sub
     ''' <summary>

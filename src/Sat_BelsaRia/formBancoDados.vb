@@ -19,6 +19,7 @@ Public Class formBancoDados
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         ' Closes the form without saving. Values already written by the change handlers stay
         ' saved.
+        Me.Close()
         Me.Dispose()
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
@@ -370,6 +371,7 @@ update tblConfiguracaoSat set  Definicao = @Definicao where Descricao = @Nomecon
 
     End Function
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        Me.Close()
         Me.Dispose()
     End Sub
 
@@ -380,6 +382,8 @@ update tblConfiguracaoSat set  Definicao = @Definicao where Descricao = @Nomecon
     Private Sub btnSairSistema_Click(sender As Object, e As EventArgs) Handles btnSairSistema.Click
         ' Ends the whole application, not just this window.
         Application.Exit()
+        ' Com esta janela modal aberta o Mono não encerra o processo.
+        End
     End Sub
 
     Private Sub formBancoDados_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
