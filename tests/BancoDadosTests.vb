@@ -209,4 +209,32 @@ Public Class BancoDadosTests
                      vendas.Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
     End Sub
 
+    <Fact>
+    Sub Novo_email_recebe_o_proximo_codigo_tambem_com_a_tabela_vazia()
+        Configurar()
+        Executar("delete from tblEmails")
+        Dim tela = Telas.Configuracao
+        tela.Show()
+        Try
+            tela.TabControl1.SelectedTab = tela.TabPage2
+            For Each email In {"arquivofiscal@loja.test", "vendas@loja.test"}
+                tela.txtEmail.Text = email
+                tela.txtSenha.Text = "Fiscal2026"
+                tela.txtHost.Text = "localhost"
+                tela.txtPorta.Text = "2525"
+                tela.cbxPadrao.Text = If(email.StartsWith("arquivo"), "ArquivoFiscal", "Outro")
+                Assert.Equal({"E-mail salvo com sucesso!"}, FecharCaixas(Sub() tela.btnSalvarEmail.PerformClick()).ToArray())
+            Next
+            Assert.Equal({"1|arquivofiscal@loja.test", "2|vendas@loja.test"},
+                         Consultar("select Cod, Email from tblEmails order by Email").Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
+
+            ' O remetente do envio mensal é achado pelo código gravado.
+            Envio_de_Email.EmailRemetenteII = ""
+            tela.selecionarEmailXML()
+            Assert.Equal("arquivofiscal@loja.test", Envio_de_Email.EmailRemetenteII)
+        Finally
+            tela.Dispose()
+        End Try
+    End Sub
+
 End Class

@@ -498,8 +498,8 @@ Servidor de saída (SMTP): mail.seuservidor.com | porta '?' | Tipo de conexão: 
             ' takes its first branch and @UltimoCodigo stays NULL. The loop starts at Max(cod) and
             ' steps up until no row has that code. Example: with a Max of 7, 7 is found, 8 is not,
             ' and the row gets 8. nvarchar + 1 converts to int, so the result is 8 and not '71'.
-            ' On an empty table Max is NULL, NULL = NULL is not true, the loop is skipped, and
-            ' NULL is passed as Cod.
+            ' On an empty table isnull turns the NULL Max into 1, which no row has, so the first
+            ' row gets 1.
             strCmdSalvar = "
 declare @NovoCodigo as int;
 declare @CodigoSugerido as nvarchar(max);
@@ -509,7 +509,7 @@ declare @UltimoCodigo as nvarchar(max);
 set @CodigoSugerido=''
 
 IF @CodigoSugerido = '' 
-     set @CodigoSugerido  =(Select Max(cod) from tblEmails)
+     set @CodigoSugerido  =(Select isnull(Max(cod),1) from tblEmails)
 ELSE 
      set @UltimoCodigo =(Select Max(cod) from tblEmails)  
 
