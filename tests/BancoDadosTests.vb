@@ -16,6 +16,18 @@ Public Class BancoDadosTests
         Return tela
     End Function
 
+    ''' <summary>As configurações de agora, para devolvê-las no fim do teste (o programa as lê do banco e do arquivo).</summary>
+    Private Shared Function Guardar() As Dictionary(Of String, Object)
+        Return Config.PropertyValues.Cast(Of Configuration.SettingsPropertyValue)().ToDictionary(Function(v) v.Name, Function(v) v.PropertyValue)
+    End Function
+
+    Private Shared Sub Restaurar(antes As Dictionary(Of String, Object))
+        For Each par In antes
+            Config(par.Key) = par.Value
+        Next
+        Config.Save()
+    End Sub
+
     Private Shared Function Valor(sql As String, ParamArray valores() As Object) As String
         Dim tabela = Consultar(sql, valores)
         Return If(tabela.Rows.Count = 0, Nothing, tabela.Rows(0)(0).ToString())
@@ -42,62 +54,58 @@ Public Class BancoDadosTests
     <Fact>
     Sub Gravar_guarda_configuracoes_arquivo_cifrado_e_tblConfiguracaoSat_que_voltam_ao_ler()
         Configurar()
+        Dim antes = Guardar()
         Executar("delete from tblConfiguracaoSat")
         Executar("insert into tblConfiguracaoSat (Descricao, Definicao, Obs) values ('Sat_Dias_Pesquisas', '9', 'antes')")
         Config.Sat_HabilitarTeste = ""
-        Config.HorasParaReiniciar = "0"
         Dim arquivo = Path.Combine(Environment.GetEnvironmentVariable("WINPATHS_ROOT"), "C", "Hermes_", "Banco", "AcessoBancoDadosSat.txt")
         If File.Exists(arquivo) Then File.Delete(arquivo)
-
         Dim tela = Telas.formBancoDados
-        tela.Show()
         Try
+            tela.Show()
             tela.cbxDiasBuscas.Text = "3"
             tela.cbxMinutosPesquisa.Text = "10"
             tela.cbxSegundosIniciar.Text = "20"
             Assert.Empty(FecharCaixas(Sub() tela.btnGravar.PerformClick()))
             Assert.Equal("Novo banco Gravado com sucesso! Click Reiniciar.", tela.lblInforme.Text)
+            Assert.Equal({"3", "10", "20"}, {Config.Sat_Dias_Pesquisas, Config.Sat_MinutosPesquisa, Config.SegundosIniciar})
+
+            ' O arquivo cifrado: uma linha por configuração, na ordem que a leitura espera.
+            Dim linhas = File.ReadAllLines(arquivo).Select(Function(l) CriptografiaDoSistema.Descriptografar(l)).ToArray()
+            Assert.Equal({Config.Sat_Local_Servidor, Config.Sat_Nome_Banco, Config.Sat_Usuario_Banco, Config.Sat_Senha_Banco,
+                          Config.MonitorarXmlMesAtual, Config.salvarXmlDiariamente, Config.EnviarEmailXmlMensal, "10", "3", "",
+                          Config.Sat_LocalXmlSat}, linhas)
+
+            ' A tabela: a chave que já existia é alterada (uma linha só), as outras são incluídas.
+            Dim tabela = Consultar("select Descricao, Definicao, Obs from tblConfiguracaoSat order by id")
+            Assert.Equal(10, tabela.Rows.Count)
+            Assert.Equal(10, tabela.Rows.Cast(Of DataRow)().Select(Function(r) r("Descricao")).Distinct().Count())
+            Assert.Equal({"Sat_Dias_Pesquisas", "3", "antes"}, tabela.Rows(0).ItemArray.Select(Function(v) v.ToString()).ToArray())
+            Assert.Equal("20", Valor("select Definicao from tblConfiguracaoSat where Descricao = 'SegundosIniciar'"))
+
+            ' Lidos de volta: o arquivo e a tabela devolvem os valores às configurações, vazios inclusive.
+            Config.Sat_Dias_Pesquisas = "7"
+            Config.Sat_HabilitarTeste = "Sim"
+            Assert.True(tela.DescriptografarAcessobancoDados())
+            Assert.Equal({"3", ""}, {Config.Sat_Dias_Pesquisas, Config.Sat_HabilitarTeste})
+            Assert.Equal(Environment.GetEnvironmentVariable("SAT_SQL_SENHA"), Config.Sat_Senha_Banco)
+
+            Config.Sat_Dias_Pesquisas = "7"
+            Config.SegundosIniciar = "5"
+            Config.Sat_HabilitarTeste = "Sim"
+            Assert.True(tela.CarregarConfiguracoesTextBoxPDV())
+            Assert.Equal({"3", "20", ""}, {Config.Sat_Dias_Pesquisas, Config.SegundosIniciar, Config.Sat_HabilitarTeste})
         Finally
             tela.Dispose()
+            Executar("delete from tblConfiguracaoSat")
+            Restaurar(antes)
         End Try
-        Assert.Equal("3", Config.Sat_Dias_Pesquisas)
-        Assert.Equal("10", Config.Sat_MinutosPesquisa)
-        Assert.Equal("20", Config.SegundosIniciar)
-
-        ' O arquivo cifrado: uma linha por configuração, na ordem que a leitura espera.
-        Dim linhas = File.ReadAllLines(arquivo).Select(Function(l) CriptografiaDoSistema.Descriptografar(l)).ToArray()
-        Assert.Equal({Config.Sat_Local_Servidor, Config.Sat_Nome_Banco, Config.Sat_Usuario_Banco, Config.Sat_Senha_Banco,
-                      Config.MonitorarXmlMesAtual, Config.salvarXmlDiariamente, Config.EnviarEmailXmlMensal, "10", "3", "",
-                      Config.Sat_LocalXmlSat}, linhas)
-
-        ' A tabela: a chave que já existia é alterada (uma linha só), as outras são incluídas.
-        Dim tabela = Consultar("select Descricao, Definicao, Obs from tblConfiguracaoSat order by id")
-        Assert.Equal(10, tabela.Rows.Count)
-        Assert.Equal(10, tabela.Rows.Cast(Of DataRow)().Select(Function(r) r("Descricao")).Distinct().Count())
-        Assert.Equal({"Sat_Dias_Pesquisas", "3", "antes"}, tabela.Rows(0).ItemArray.Select(Function(v) v.ToString()).ToArray())
-        Assert.Equal("20", Valor("select Definicao from tblConfiguracaoSat where Descricao = 'SegundosIniciar'"))
-
-        ' Lidos de volta: o arquivo e a tabela devolvem os valores às configurações, vazios inclusive.
-        Config.Sat_Dias_Pesquisas = "7"
-        Config.Sat_HabilitarTeste = "Sim"
-        Assert.True(Telas.formBancoDados.DescriptografarAcessobancoDados())
-        Assert.Equal("3", Config.Sat_Dias_Pesquisas)
-        Assert.Equal("", Config.Sat_HabilitarTeste)
-        Assert.Equal(Environment.GetEnvironmentVariable("SAT_SQL_SENHA"), Config.Sat_Senha_Banco)
-
-        Config.Sat_Dias_Pesquisas = "7"
-        Config.SegundosIniciar = "5"
-        Config.Sat_HabilitarTeste = "Sim"
-        Assert.True(Telas.formBancoDados.CarregarConfiguracoesTextBoxPDV())
-        Assert.Equal("3", Config.Sat_Dias_Pesquisas)
-        Assert.Equal("20", Config.SegundosIniciar)
-        Assert.Equal("", Config.Sat_HabilitarTeste)
-        Telas.formBancoDados.Dispose()
     End Sub
 
     <Fact>
     Sub Carga_depois_do_inicio_mostra_conexao_PDVs_Sat_e_le_empresa_cartoes_e_configuracoes()
         Dim tela = NovaForm1()
+        Dim antes = Guardar()
         Executar("delete from tblCadastroCaixa")
         Executar("insert into tblCadastroCaixa (NumCadCaixa, NumeroPcTerminal, Monitorado, NomeSat) values ('1', 'CAIXA01', 'Sim', 'SAT Loja'), ('2', 'CAIXA02', '', ''), ('3', 'CAIXA03', NULL, NULL)")
         Executar("delete from tblSat")
@@ -126,16 +134,18 @@ Public Class BancoDadosTests
             Assert.Contains("CNPJ: 11111111000191  IE: 111111111111", Dados_Empresa.cadastro_Dados_Empresa)
             Assert.Equal("Debito", Telas.FormCartoes.BuscarTipo_Cartao("Elo Débito"))
             Assert.Equal("3", Telas.FormCartoes.BuscarTipo_Monetario("Visa Crédito"))
-            Assert.Equal("4", Config.Sat_Dias_Pesquisas)
-            Assert.Equal("10", Config.SegundosIniciar)
+            Assert.Equal({"4", "10", "Não"}, {Config.Sat_Dias_Pesquisas, Config.SegundosIniciar, Config.EnviarEmailXmlMensal})
         Finally
             Telas.Form1 = Nothing
+            Executar("delete from tblConfiguracaoSat")
+            Restaurar(antes)
         End Try
     End Sub
 
     <Fact>
     Sub Salvar_torna_monitorados_so_os_PDVs_marcados()
         Dim tela = NovaForm1()
+        Dim antes = Guardar()
         Executar("delete from tblCadastroCaixa")
         Executar("insert into tblCadastroCaixa (NumCadCaixa, NumeroPcTerminal, Monitorado, NomeSat) values ('1', 'CAIXA01', 'Sim', 'SAT Velho'), ('2', 'CAIXA02', '', ''), ('3', 'CAIXA03', NULL, NULL)")
         Executar("delete from tblSat")
@@ -148,15 +158,15 @@ Public Class BancoDadosTests
             tela.lstPDVs.Items(1).Checked = True
             tela.lstPDVs.Items(2).Checked = True
 
-            Dim caixas = FecharCaixas(Sub() tela.btnSalvar.PerformClick())
+            Assert.Equal({"2','3"}, FecharCaixas(Sub() tela.btnSalvar.PerformClick()).ToArray())
 
-            Assert.Equal({"2','3"}, caixas.ToArray())
-            Dim caixasDb = Consultar("select NumCadCaixa, Monitorado, NomeSat from tblCadastroCaixa order by NumCadCaixa")
             Assert.Equal({"1||", "2|Sim|SAT Loja", "3|Sim|SAT Loja"},
-                         caixasDb.Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
+                         Consultar("select NumCadCaixa, Monitorado, NomeSat from tblCadastroCaixa order by NumCadCaixa").Rows.Cast(Of DataRow)().
+                             Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
             Assert.Equal({False, True, True}, tela.lstPDVs.Items.Cast(Of ListViewItem).Select(Function(i) i.Checked).ToArray())
         Finally
             Telas.Form1 = Nothing
+            Restaurar(antes)
         End Try
     End Sub
 
