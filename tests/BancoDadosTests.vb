@@ -143,6 +143,38 @@ Public Class BancoDadosTests
     End Sub
 
     <Fact>
+    Sub Inicio_sem_configuracoes_le_o_arquivo_de_acesso_e_carrega_o_Sat_deste_computador()
+        Configurar()
+        Dim antes = Guardar()
+        Dim arquivo = Path.Combine(Environment.GetEnvironmentVariable("WINPATHS_ROOT"), "C", "Hermes_", "Banco", "AcessoBancoDadosSat.txt")
+        Directory.CreateDirectory(Path.GetDirectoryName(arquivo))
+        File.WriteAllLines(arquivo, {Config.Sat_Local_Servidor, Config.Sat_Nome_Banco, Config.Sat_Usuario_Banco, Config.Sat_Senha_Banco,
+                                     Config.MonitorarXmlMesAtual, Config.salvarXmlDiariamente, Config.EnviarEmailXmlMensal,
+                                     Config.Sat_MinutosPesquisa, Config.Sat_Dias_Pesquisas, Config.Sat_HabilitarTeste, Config.Sat_LocalXmlSat}.
+                                   Select(Function(v) CriptografiaDoSistema.CriptografarArquivo(v)))
+        Executar("delete from tblSat")
+        Executar("insert into tblSat (Codigo, NomeSat, Fabricante, NomeComputador) values ('6', 'SAT Caixa', 'Kryptus', @p0)", Environment.MachineName)
+        Config.Sat_Local_Servidor = ""
+        Config.Sat_Nome_Banco = ""
+        Config.Sat_Usuario_Banco = ""
+        Config.Sat_Senha_Banco = ""
+        Telas.Form1 = Nothing
+        Dim tela = Telas.Form1
+        tela.ControleSat.Enabled = False
+        Try
+            ' Como o relógio faz: iniciar lê o arquivo; a volta seguinte acha o banco e carrega.
+            tela.iniciar()
+            Assert.Equal(Environment.GetEnvironmentVariable("SAT_SQL_SERVIDOR"), Config.Sat_Local_Servidor)
+            Assert.Empty(FecharCaixas(Sub() tela.conexaoBanco()))
+            Assert.Equal("Conectado", tela.lblConexao.Text)
+            Assert.Equal({"6", "SAT Caixa", "Kryptus"}, {tela.lblCodigoSat.Text, tela.lblNomeSat.Text, tela.lblFabricante.Text})
+        Finally
+            Telas.Form1 = Nothing
+            Restaurar(antes)
+        End Try
+    End Sub
+
+    <Fact>
     Sub Salvar_torna_monitorados_so_os_PDVs_marcados()
         Dim tela = NovaForm1()
         Dim antes = Guardar()

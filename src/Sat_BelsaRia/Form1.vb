@@ -21,9 +21,9 @@ Public Class Form1
               My.Settings.Sat_Senha_Banco & "; " & _
               "Min Pool Size=5;Max Pool Size=250; Connect Timeout=3"
     ''' <summary>
-    ''' strCon_Sat above is built once, when the form is created, from the settings of that moment,
-    ''' so later changes to the database settings take effect only in a new instance. Connect
-    ''' Timeout=3 limits a failed Open to about three seconds.
+    ''' strCon_Sat above is built when the form is created, from the settings of that moment, and
+    ''' again by iniciar after it reads the access file; other changes to the database settings take
+    ''' effect only in a new instance. Connect Timeout=3 limits a failed Open to about three seconds.
     ''' </summary>
     Dim con_Sat As SqlConnection = New SqlConnection(strCon_Sat)
     Dim Cmd_Sat As SqlCommand
@@ -290,6 +290,12 @@ Public Class Form1
             Else
                 'verificamos se o sistema está habilitado ou configuramos o acesso ao banco de dados.
                 If formBancoDados.DescriptografarAcessobancoDados() Then
+                    ' strCon_Sat was built from the empty settings; the file has just filled them.
+                    strCon_Sat = "server = " & My.Settings.Sat_Local_Servidor & ";" & _
+              "database = " & My.Settings.Sat_Nome_Banco & ";" & vbCrLf & _
+              "uid = " & My.Settings.Sat_Usuario_Banco & "; pwd = " & _
+              My.Settings.Sat_Senha_Banco & "; " & _
+              "Min Pool Size=5;Max Pool Size=250; Connect Timeout=3"
                     Exit Sub
                 Else
                     'caso não tenha ... exibimos o formulario de configuração do banco de dados.
