@@ -252,6 +252,32 @@ Public Class BancoDadosTests
     End Sub
 
     <Fact>
+    Sub Vendas_de_caixa_aberto_vao_ao_Sat_na_primeira_volta_tambem_com_contador_nulo()
+        NovaForm1()
+        Executar("delete from tblGeradoXmlVenda where CodigoVenda in ('9301', '9302', '9303')")
+        Executar("delete from tblSatMansagemRetorno where CodigoVenda in (9301, 9302, 9303)")
+        Executar("insert into tblSatMansagemRetorno (CodigoVenda, RetornoSat, DataHoraAtualizacao) values (0, '1|08000|SAT em operação||', GETDATE())")
+        Executar("delete from tblCupomVenda where CodigoVenda in ('9301', '9302', '9303')")
+        Executar("delete from tblAberturaCaixa where NumeroCaixa in ('930', '931')")
+        Executar("delete from tblCadastroCaixa where NumeroPcTerminal in ('CAIXA93A', 'CAIXA93F')")
+        Executar("insert into tblCadastroCaixa (NumCadCaixa, NumeroPcTerminal) values ('93', 'CAIXA93A'), ('94', 'CAIXA93F')")
+        Executar("insert into tblAberturaCaixa (NumeroCaixa, NumeroPcTerminal, Situacao) values ('930', 'CAIXA93A', 'Aberto'), ('931', 'CAIXA93F', 'fechado')")
+        Executar("insert into tblCupomVenda (CodigoVenda, NumeroAberturaCaixa) values ('9301', '930'), ('9302', '931'), ('9303', '930')")
+        Executar("insert into tblGeradoXmlVenda (CodigoVenda, xmlGerado, Cpf_Cnpj, Sat, Situacao, ContadorEnvio) values ('9301', '<CFe/>', '', 'Sim', 'Aguardando', NULL), ('9302', '<CFe/>', '', 'Sim', 'Aguardando', NULL), ('9303', '<CFe/>', '', 'Sim', 'Aguardando', 3)")
+        Try
+            FecharCaixas(Sub() BuscarVendaSat.Buscar_Vendas_Aberto("Kryptus"))
+
+            ' Só a venda do caixa aberto, ainda sem envios, chega ao aparelho (a resposta fica no log).
+            Assert.Equal({"9301"}, Consultar("select distinct CodigoVenda from tblSatMansagemRetorno where CodigoVenda in (9301, 9302, 9303)").
+                                       Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString()).ToArray())
+            Assert.Equal("", Valor("select ContadorEnvio from tblGeradoXmlVenda where CodigoVenda = '9302'"))
+            Assert.Equal("3", Valor("select ContadorEnvio from tblGeradoXmlVenda where CodigoVenda = '9303'"))
+        Finally
+            Telas.Form1 = Nothing
+        End Try
+    End Sub
+
+    <Fact>
     Sub Novo_email_recebe_o_proximo_codigo_tambem_com_a_tabela_vazia()
         Configurar()
         Executar("delete from tblEmails")

@@ -29,7 +29,7 @@ Module BuscarVendaSat
             Dim strComandoVendasPendentesAberto As String = "update tblgeradoxmlvenda set ContadorEnvio = isnull(ContadorEnvio,0) + 1
 from tblgeradoxmlvenda  (NOLOCK) a, tblCupomVenda (NOLOCK)  b, tblAberturaCaixa  (NOLOCK) c, tblCadastroCaixa (NOLOCK)  d
         where a.Situacao='Aguardando' and a.Sat='Sim' and b.CodigoVenda=a.CodigoVenda and
-        b.NumeroAberturaCaixa=c.NumeroCaixa and c.NumeroPcTerminal = d.NumeroPcTerminal and ContadorEnvio < 3 and c.Situacao = 'Aberto'
+        b.NumeroAberturaCaixa=c.NumeroCaixa and c.NumeroPcTerminal = d.NumeroPcTerminal and isnull(ContadorEnvio,0) < 3 and c.Situacao = 'Aberto'
 
 select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
         from tblgeradoxmlvenda  (NOLOCK) a, tblCupomVenda  (NOLOCK) b, tblAberturaCaixa  (NOLOCK) c, tblCadastroCaixa (NOLOCK)  d
@@ -97,7 +97,7 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
             Dim strComandoVendasPendentesAberto As String = "update tblgeradoxmlvenda set ContadorEnvio = isnull(ContadorEnvio,0) + 1
 from tblgeradoxmlvenda  (NOLOCK) a, tblCupomVenda (NOLOCK)  b, tblAberturaCaixa  (NOLOCK) c, tblCadastroCaixa (NOLOCK)  d
         where a.Situacao='Aguardando' and a.Sat='Sim' and b.CodigoVenda=a.CodigoVenda and
-        b.NumeroAberturaCaixa=c.NumeroCaixa and c.NumeroPcTerminal = d.NumeroPcTerminal and ContadorEnvio < 3 and c.Situacao = 'fechado'
+        b.NumeroAberturaCaixa=c.NumeroCaixa and c.NumeroPcTerminal = d.NumeroPcTerminal and isnull(ContadorEnvio,0) < 3 and c.Situacao = 'fechado'
 
 select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
         from tblgeradoxmlvenda  (NOLOCK) a, tblCupomVenda  (NOLOCK) b, tblAberturaCaixa  (NOLOCK) c, tblCadastroCaixa (NOLOCK)  d
