@@ -1,9 +1,7 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Banco de Dados (formBancoDados), a carga depois do início (Form1.iniciar), Salvar dos PDVs,
-''' Log Sat e as correções de situação das vendas, pelo código do programa e pelo substituto do
-''' SQL Server.
+''' Log Sat e o SQL em que esses trabalhos se apoiam (situação das vendas, contador de envios,
+''' código do e-mail), pelo código do programa e pelo substituto do SQL Server.
 ''' </summary>
 Public Class BancoDadosTests
 
