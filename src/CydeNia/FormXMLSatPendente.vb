@@ -196,13 +196,13 @@ Public Class FormXMLSatPendente
         Dim NumeroExtrato As String = ""
 
         ' The seventh pipe-separated field of the device answer holds the receipt XML in Base64,
-        ' read here as ASCII. If there are fewer than seven fields or the Base64 is bad, this
+        ' read here as UTF-8. If there are fewer than seven fields or the Base64 is bad, this
         ' throws before anything is saved, and nothing in this method catches it.
         Dim XMLBUFFER() As Byte = Convert.FromBase64String(RetornoSat.ToString.Split("|"c)(6).ToString)
 
         ' The value stored in XmlRetorno is this re-serialized element, not the decoded text as
         ' received.
-        Dim doc As XElement = XElement.Parse(System.Text.Encoding.ASCII.GetString(XMLBUFFER))
+        Dim doc As XElement = XElement.Parse(System.Text.Encoding.UTF8.GetString(XMLBUFFER))
         Dim conteudo As String = doc.ToString
 
         Dim navigator As XPathNavigator = doc.CreateNavigator

@@ -415,10 +415,10 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                         ' False is returned.
                         alterarStatusCancelamentoSat(codigoVenda)
 
-                        ' Field 6 is base64 of the CFeCanc XML, decoded as ASCII. Field 8 is
+                        ' Field 6 is base64 of the CFeCanc XML, decoded as UTF-8. Field 8 is
                         ' passed on unchanged.
                         Dim BaseCodigo As Byte() = Convert.FromBase64String(statusSessaoCancel.ToString.Split("|")(6).ToString)
-                        Dim BaseChave As XElement = XElement.Parse(Encoding.ASCII.GetString(BaseCodigo))
+                        Dim BaseChave As XElement = XElement.Parse(Encoding.UTF8.GetString(BaseCodigo))
 
                         Dim BaseCodigoXMLCancelamento As String = statusSessaoCancel.ToString.Split("|")(8).ToString
                         Dim BaseChaveCodXMLCancelamento As String = BaseChave.ToString
@@ -931,10 +931,10 @@ select top 1 @qtd as qtdEncontrada from tblSatMansagemRetorno"
                             alterarStatusCupomSat(codigoVenda)
                         End If
                         If ultimoRetornoEnviarDadosVend = "06000" Then
-                            ' Field 6 is base64 of the CFe XML, decoded as ASCII. Fields 8 and 9
+                            ' Field 6 is base64 of the CFe XML, decoded as UTF-8. Fields 8 and 9
                             ' go on unchanged to the daily file and the database.
                             Dim BaseCodigo As Byte() = Convert.FromBase64String(statusSessaoEnviarDadosVend.ToString.Split("|")(6).ToString)
-                            Dim BaseChave As XElement = XElement.Parse(Encoding.ASCII.GetString(BaseCodigo))
+                            Dim BaseChave As XElement = XElement.Parse(Encoding.UTF8.GetString(BaseCodigo))
 
                             Dim BaseCodigoXML As String = statusSessaoEnviarDadosVend.ToString.Split("|")(8).ToString
                             Dim BaseCodigoXMLVendaOk As String = statusSessaoEnviarDadosVend.ToString.Split("|")(9).ToString

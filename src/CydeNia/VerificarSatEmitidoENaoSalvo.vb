@@ -94,10 +94,10 @@ and not exists (select*from tblRetornoSatXml (NOLOCK) a where a.codigovenda = b.
 
                     Dim base64EncodedBytes As Byte() = System.Convert.FromBase64String(conteudoRetorno)
 
-                    ' The bytes are decoded as ASCII before parsing. Bad base64 or bad XML goes to
+                    ' The bytes are decoded as UTF-8 before parsing. Bad base64 or bad XML goes to
                     ' the catch below, which writes a file for this sale and moves on to the next
                     ' one.
-                    Dim XMLContentRetorno = XElement.Parse(System.Text.Encoding.ASCII.GetString(base64EncodedBytes))
+                    Dim XMLContentRetorno = XElement.Parse(System.Text.Encoding.UTF8.GetString(base64EncodedBytes))
 
                     Dim numerosessaoRetorno As String = infos_retorno.ToString().Split("|")(8).ToString()
                     Dim retornoSat As String = infos_retorno.ToString().Split("|")(9).ToString()
