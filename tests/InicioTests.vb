@@ -2,6 +2,7 @@ Public Class InicioTests
 
     <Fact>
     Sub Inicio_abre_Form1_parado_com_os_padroes_gravados()
+        Configurar()
         Config.Sat_Dias_Pesquisas = ""
         Config.Sat_MinutosPesquisa = ""
         Dim tela = Telas.Form1
