@@ -3,8 +3,10 @@
 -- SQL counts, adds or converts, nvarchar(max) for XML and device replies, nvarchar(n) otherwise.
 -- No keys, indexes or constraints: the program relies on none.
 
+-- NumeroExtrato is int: the program stores nCFe ("000042") and FormDetalhesXML matches the
+-- stored number with a bare counter (42) when it looks for gaps.
 CREATE TABLE tblRetornoSatXml (
-    NumeroExtrato nvarchar(100),
+    NumeroExtrato int,
     ChaveConsulta nvarchar(100),
     ValorCupom nvarchar(50),
     XmlRetorno nvarchar(max),
@@ -21,7 +23,7 @@ CREATE TABLE tblRetornoSatXml (
 GO
 
 CREATE TABLE tblCancelamentoSatXml (
-    NumeroExtrato nvarchar(100),
+    NumeroExtrato int,
     ChaveConsulta nvarchar(100),
     ValorCupom nvarchar(50),
     XmlRetorno nvarchar(max),
