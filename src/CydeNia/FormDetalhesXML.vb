@@ -765,6 +765,7 @@ Partial Public Class FormDetalhesXML
                 contItem = 0
                 contador = contador + 1
                 extrato = encontrarNumeroExtrato(contador)
+                quit = ""
 
 
             End If
