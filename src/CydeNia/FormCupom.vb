@@ -7,7 +7,9 @@ Public Class FormCupom
 
     End Sub
     Public Sub sair()
-        ' Disposes rather than closes, so this instance cannot be shown again.
+        ' Closes first, so ShowDialog returns under Mono too, then disposes, so this instance
+        ' cannot be shown again.
+        Close()
         Dispose()
     End Sub
     Private Sub btnSair_Click(sender As Object, e As EventArgs) Handles btnSair.Click
