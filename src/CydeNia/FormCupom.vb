@@ -7,10 +7,9 @@ Public Class FormCupom
 
     End Sub
     Public Sub sair()
-        ' Closes first, so ShowDialog returns under Mono too, then disposes, so this instance
-        ' cannot be shown again.
+        ' Closes rather than disposes: under Mono a modal form that disposes itself never returns
+        ' from ShowDialog. The same instance shows the next coupon.
         Close()
-        Dispose()
     End Sub
     Private Sub btnSair_Click(sender As Object, e As EventArgs) Handles btnSair.Click
         sair()
