@@ -9,7 +9,6 @@ Public Class FormAguarde
     Sub sair()
 
         Me.Close()
-        Me.Dispose()
     End Sub
     Sub contadoroperacao()
 
