@@ -10,6 +10,9 @@ Module Aguarde_Em_Andamento
             ' Starts a wait thread only when no FormAguarde is open, so repeated calls don't stack
             ' dialogs.
             If Application.OpenForms().OfType(Of FormAguarde).Count() <= 0 Then
+                ' Cleared before the thread starts, so an old "Fechar" isn't read by the new
+                ' dialog and a Finalizar_espera that comes first isn't undone by it.
+                Fechar_Form_Aguarde = ""
                 Esperar = New System.Threading.Thread(AddressOf Abrir_Tela_Espera)
                 ' A background thread does not keep the process alive on exit.
                 Esperar.IsBackground = True
@@ -25,8 +28,6 @@ Module Aguarde_Em_Andamento
     Public Sub Abrir_Tela_Espera()
         Try
 
-            ' Cleared first so an old "Fechar" isn't read by the new dialog.
-            Fechar_Form_Aguarde = ""
             FormAguarde.ShowDialog()
 
 
