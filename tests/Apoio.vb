@@ -91,6 +91,27 @@ Friend Module Apoio
         Return vistas
     End Function
 
+    ''' <summary>Roda a ação, lê o texto do cupom (FormCupom) que ela mostrar e o fecha no Sair, como o usuário.</summary>
+    Public Function LerCupom(acao As Action) As String
+        Dim texto As String = Nothing
+        Dim relogio As New Timer With {.Interval = 100}
+        AddHandler relogio.Tick,
+            Sub()
+                For Each cupom In Application.OpenForms.OfType(Of FormCupom).Where(Function(f) f.Visible).ToList()
+                    texto = cupom.txtCupomSat.Text
+                    cupom.btnSair.PerformClick()
+                Next
+            End Sub
+        relogio.Start()
+        Try
+            acao()
+        Finally
+            relogio.Stop()
+            relogio.Dispose()
+        End Try
+        Return texto
+    End Function
+
     ''' <summary>Deixa a fila de mensagens andar um pouco, como o tempo passa para o usuário.</summary>
     Public Sub Esperar(milissegundos As Integer)
         Dim fim = Now.AddMilliseconds(milissegundos)

@@ -11,9 +11,6 @@ Public Class ArquivosTests
         "<total><ICMSTot><vICMS>0.00</vICMS><vProd>7.00</vProd></ICMSTot><vCFe>7.00</vCFe></total>" &
         "<pgto><MP><cMP>01</cMP><vMP>10.00</vMP></MP><vTroco>3.00</vTroco></pgto></infCFe></CFe>"
 
-    Private Const Cancelamento As String = "<CFeCanc><infCFe Id=""CFe35261211222333000181590000000020000021234561""><ide><nCFe>000002</nCFe><dEmi>20261215</dEmi><hEmi>103000</hEmi><nserieSAT>900000001</nserieSAT></ide>" &
-        "<total><vCFe>7.00</vCFe></total></infCFe></CFeCanc>"
-
     ''' <summary>Caminho real de um arquivo que o programa nomeia C:\Taltedex_\...</summary>
     Private Shared Function NoDisco(ParamArray partes() As String) As String
         Return Path.Combine({Unidade, "Taltedex_"}.Concat(partes).ToArray())
@@ -63,31 +60,6 @@ Public Class ArquivosTests
     End Sub
 
     <Fact>
-    Sub Cupons_de_venda_e_cancelamento_ficam_no_arquivo_que_a_tela_mostra()
-        Configurar()
-        Telas.Form1.ControleSat.Enabled = False
-        Config.Sat_LocalXmlSat = ""
-        Telas.Form1.localXml()
-        Dim impressoes = NoDisco("Impressoes_")
-        Directory.CreateDirectory(impressoes)
-        File.WriteAllText(Path.Combine(impressoes, "VendaSat.txt"), "cupom antigo")
-        File.WriteAllText(Path.Combine(impressoes, "SatCancelRetorno.txt"), "cupom antigo")
-
-        ' Como o duplo clique de Detalhes xml Sat: grava o XML e imprime o cupom.
-        XElement.Parse(Venda).Save(Local_XML_Sat.localxmlSatVendaRetorno)
-        Dim mostrado = FecharCupom(Sub() Telas.FormMontagemSat.BotaoImprimirCupom())
-        Dim gravado = File.ReadAllText(Path.Combine(impressoes, "VendaSat.txt"))
-        Assert.Contains("CFe35261211222333000181590000000010000011234560", gravado)
-        Assert.Equal(gravado, mostrado)
-
-        XElement.Parse(Cancelamento).Save(Local_XML_Sat.localxmlSatCancelRetorno)
-        mostrado = FecharCupom(Sub() Telas.FormMontagemSat.impressaoCupomSatCancel())
-        gravado = File.ReadAllText(Path.Combine(impressoes, "SatCancelRetorno.txt"))
-        Assert.Contains("CFe35261211222333000181590000000020000021234561", gravado)
-        Assert.Equal(gravado, mostrado)
-    End Sub
-
-    <Fact>
     Sub Processo_completo_exporta_e_compacta_o_mes_anterior()
         Configurar()
         Dim mes = New Date(Now.Year, Now.Month, 1).AddMonths(-1)
@@ -111,7 +83,11 @@ Public Class ArquivosTests
         Try
             tela.cbxSituacao.Text = "Todas"
             tela.btnProcessoCompleto.PerformClick()
-            Esperar(2500)
+            ' A janela Aguarde confere o pedido de fechar uma vez por segundo.
+            Dim limite = Now.AddSeconds(15)
+            Do
+                Esperar(200)
+            Loop While Application.OpenForms.OfType(Of FormAguarde)().Any() AndAlso Now < limite
             Assert.Empty(Application.OpenForms.OfType(Of FormAguarde)())
 
             Dim esperados = {"CFeCancelamento.xml", "CFePrimeiroDia.xml", "CFeUltimoDia.xml"}
@@ -123,26 +99,5 @@ Public Class ArquivosTests
             tela.Dispose()
         End Try
     End Sub
-
-    ''' <summary>Roda a impressão fechando a prévia do cupom (botão sair) e devolve o texto mostrado.</summary>
-    Private Shared Function FecharCupom(acao As Action) As String
-        Dim texto As String = Nothing
-        Dim relogio As New Timer With {.Interval = 100}
-        AddHandler relogio.Tick,
-            Sub()
-                Dim cupom = Application.OpenForms.OfType(Of FormCupom).FirstOrDefault(Function(f) f.Visible)
-                If cupom IsNot Nothing Then
-                    texto = cupom.txtCupomSat.Text
-                    cupom.btnSair.PerformClick()
-                End If
-            End Sub
-        relogio.Start()
-        Try
-            acao()
-        Finally
-            relogio.Dispose()
-        End Try
-        Return texto
-    End Function
 
 End Class

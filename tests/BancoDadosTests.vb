@@ -156,9 +156,7 @@ Public Class BancoDadosTests
         Config.Sat_Nome_Banco = ""
         Config.Sat_Usuario_Banco = ""
         Config.Sat_Senha_Banco = ""
-        Telas.Form1 = Nothing
-        Dim tela = Telas.Form1
-        tela.ControleSat.Enabled = False
+        Dim tela = NovaForm1()
         Try
             ' Como o relógio faz: iniciar lê o arquivo; a volta seguinte acha o banco e carrega.
             tela.iniciar()

@@ -237,26 +237,6 @@ Public Class DetalhesXmlTests
         AguardarTela(Telas.FormDetalhesXML)
     End Sub
 
-    ''' <summary>Roda a ação e devolve o texto do cupom que ela mostrar (FormCupom), que fecha no Sair.</summary>
-    Private Function LerCupom(acao As Action) As String
-        Dim texto As String = Nothing
-        Dim relogio As New Timer With {.Interval = 100}
-        AddHandler relogio.Tick,
-            Sub()
-                For Each tela In Application.OpenForms.OfType(Of FormCupom).Where(Function(f) f.Visible).ToList()
-                    texto = tela.txtCupomSat.Text
-                    tela.btnSair.PerformClick()
-                Next
-            End Sub
-        relogio.Start()
-        Try
-            acao()
-        Finally
-            relogio.Dispose()
-        End Try
-        Return texto
-    End Function
-
     ' Dados: CF-e no leiaute do SAT (como o substituto do aparelho os emite), reduzidos.
 
     Private Function Chave(nCFe As String, cNF As String) As String

@@ -99,29 +99,6 @@ Public Class SatTests
         CType(GetType(Form1).GetField("Hora_", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(tela), Thread)?.Join()
     End Sub
 
-    ''' <summary>Roda a ação, lê o texto do FormCupom que ela abrir e o fecha, como o usuário.</summary>
-    Private Function LerCupom(acao As Action) As String
-        Dim texto As String = Nothing
-        Dim relogio As New Windows.Forms.Timer With {.Interval = 100}
-        AddHandler relogio.Tick,
-            Sub()
-                For Each janela As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If TypeOf janela Is FormCupom AndAlso janela.Visible Then
-                        texto = DirectCast(janela, FormCupom).txtCupomSat.Text
-                        janela.Close()
-                    End If
-                Next
-            End Sub
-        relogio.Start()
-        Try
-            acao()
-        Finally
-            relogio.Stop()
-            relogio.Dispose()
-        End Try
-        Return texto
-    End Function
-
     ' ---------------------------------------------------------------- trabalho 4
 
     <Fact>
@@ -372,8 +349,15 @@ Public Class SatTests
         EnviarDadosVend(codigo, Valor("select xmlGerado from tblGeradoXmlVenda where CodigoVenda = @p0", codigo), "", tela.lblFabricante.Text)
         Dim venda = Consultar("select ChaveConsulta, XmlRetorno from tblRetornoSatXml where CodigoVenda = @p0", codigo).Rows(0)
 
+        ' O cupom mostrado é o arquivo que a impressão grava (por cima do anterior).
+        Dim impressoes = Path.Combine(Environment.GetEnvironmentVariable("WINPATHS_ROOT"), "C", "Taltedex_", "Impressoes_")
+        Directory.CreateDirectory(impressoes)
+        File.WriteAllText(Path.Combine(impressoes, "VendaSat.txt"), "cupom antigo")
+        File.WriteAllText(Path.Combine(impressoes, "SatCancelRetorno.txt"), "cupom antigo")
+
         XElement.Parse(CStr(venda("XmlRetorno"))).Save(Local_XML_Sat.localxmlSatVendaRetorno)
         Dim cupom = LerCupom(Sub() Telas.FormMontagemSat.BotaoImprimirCupom())
+        Assert.Equal(File.ReadAllText(Path.Combine(impressoes, "VendaSat.txt")), cupom)
         Assert.Contains("Pão de queijo", cupom)
         Assert.Contains("Café", cupom)
         Assert.Matches("TOTAL A Receber R\$\s+13\.00", cupom)
@@ -384,6 +368,7 @@ Public Class SatTests
         Dim canc = Consultar("select ChaveConsulta, XmlRetorno from tblCancelamentoSatXml where CodigoVenda = @p0", codigo).Rows(0)
         XElement.Parse(CStr(canc("XmlRetorno"))).Save(Local_XML_Sat.localxmlSatCancelRetorno)
         cupom = LerCupom(Sub() Telas.FormMontagemSat.impressaoCupomSatCancel())
+        Assert.Equal(File.ReadAllText(Path.Combine(impressoes, "SatCancelRetorno.txt")), cupom)
         Assert.Contains("CANCELAMENTO", cupom)
         Assert.Contains("TOTAL: 13.00", cupom)
         Assert.EndsWith(CStr(canc("ChaveConsulta")), cupom.TrimEnd())
