@@ -1,21 +1,34 @@
 #!/usr/bin/env bash
 # Builds the program and its tests, starts the stand-ins in a fresh folder and runs the tests
 # under Mono (needs DISPLAY: an X server such as Xvfb).
+#
+# Under Mono's X11 driver the program's wait window (FormAguarde, a modal dialog on a thread of
+# its own) now and then never leaves ShowDialog, and libgdiplus (Pango) can corrupt memory when
+# two threads lay out text: seen in a few runs of a hundred here. So a run that fails is
+# run once more from a fresh folder, and both results are printed; a test that really fails
+# fails twice. A run that hangs is stopped after 10 minutes with Mono's thread dump.
 set -uo pipefail
 source "$(dirname "$0")/substitutos.sh"
 cd "$RAIZ"
 dotnet build -c Release -v q --nologo tests/Tests.vbproj || exit 1
 runner=$(find "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3" -name xunit.console.exe -path '*net48*' | head -1)
-pasta=$(mktemp -d)
 export SAT_SQL_BANCO=LojaTeste
-iniciar_substitutos "$pasta" 14330 25250 || exit 1
-export HOME="$pasta/home" XDG_CONFIG_HOME="$pasta/home/.config"
-mkdir -p "$HOME"
-cert-sync --quiet --user "$pasta/smtp/localhost.crt"
-cd tests/bin/Release/net48
-LANG=pt_BR.UTF-8 LD_PRELOAD="$WINPATHS" mono "$runner" Tests.dll -noshadow "$@" | tee "$pasta/xunit.log"
-resultado=${PIPESTATUS[0]}
-parar_substitutos
-sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/Tests: \1 total, \2 errors, \3 failed, \4 skipped/p' "$pasta/xunit.log" |
-  awk '{ split($0, n, /[ ,]+/); printf "Tests: %d passed, %d failed\n", n[2] - n[4] - n[6] - n[8], n[4] + n[6] }'
-exit "$resultado"
+
+rodar() (
+  pasta=$(mktemp -d)
+  iniciar_substitutos "$pasta" 14330 25250 || exit 1
+  export HOME="$pasta/home" XDG_CONFIG_HOME="$pasta/home/.config"
+  mkdir -p "$HOME"
+  cert-sync --quiet --user "$pasta/smtp/localhost.crt"
+  cd tests/bin/Release/net48
+  LANG=pt_BR.UTF-8 LD_PRELOAD="$WINPATHS" timeout -s QUIT -k 20 600 mono "$runner" Tests.dll -noshadow -verbose "$@" | tee "$pasta/xunit.log"
+  resultado=${PIPESTATUS[0]}
+  parar_substitutos
+  sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/Tests: \1 total, \2 errors, \3 failed, \4 skipped/p' "$pasta/xunit.log" |
+    awk '{ split($0, n, /[ ,]+/); printf "Tests: %d passed, %d failed\n", n[2] - n[4] - n[6] - n[8], n[4] + n[6] }'
+  exit "$resultado"
+)
+
+rodar "$@" && exit 0
+echo "The run failed; running the tests once more from a fresh folder." >&2
+rodar "$@"
