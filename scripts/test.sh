@@ -6,7 +6,9 @@
 # its own) now and then never leaves ShowDialog, and libgdiplus (Pango) can corrupt memory when
 # two threads lay out text: seen in a few runs of a hundred here. So a run that fails is
 # run once more from a fresh folder, and both results are printed; a test that really fails
-# fails twice. A run that hangs is stopped after 10 minutes with Mono's thread dump.
+# fails twice. A run that hangs is stopped after 5 minutes with Mono's thread dump. Most of those
+# faults came from finalizers freeing fonts while another thread made some: a nursery large enough
+# for the whole run leaves few collections, hence few finalizer runs.
 set -uo pipefail
 source "$(dirname "$0")/substitutos.sh"
 cd "$RAIZ"
@@ -21,7 +23,7 @@ rodar() (
   mkdir -p "$HOME"
   cert-sync --quiet --user "$pasta/smtp/localhost.crt"
   cd tests/bin/Release/net48
-  LANG=pt_BR.UTF-8 LD_PRELOAD="$WINPATHS" timeout -s QUIT -k 20 600 mono "$runner" Tests.dll -noshadow -verbose "$@" | tee "$pasta/xunit.log"
+  LANG=pt_BR.UTF-8 LD_PRELOAD="$WINPATHS" MONO_GC_PARAMS=nursery-size=512m timeout -s QUIT -k 20 300 mono "$runner" Tests.dll -noshadow -verbose "$@" | tee "$pasta/xunit.log"
   resultado=${PIPESTATUS[0]}
   parar_substitutos
   sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/Tests: \1 total, \2 errors, \3 failed, \4 skipped/p' "$pasta/xunit.log" |
