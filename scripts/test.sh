@@ -2,13 +2,13 @@
 # Builds the program and its tests, starts the stand-ins in a fresh folder and runs the tests
 # under Mono (needs DISPLAY: an X server such as Xvfb).
 #
-# Under Mono's X11 driver the program's wait window (FormAguarde, a modal dialog on a thread of
-# its own) now and then never leaves ShowDialog, and libgdiplus (Pango) can corrupt memory when
-# two threads lay out text: seen in a few runs of a hundred here. So a run that fails is
-# run once more from a fresh folder, and both results are printed; a test that really fails
-# fails twice. A run that hangs is stopped after 5 minutes with Mono's thread dump. Most of those
-# faults came from finalizers freeing fonts while another thread made some: a nursery large enough
-# for the whole run leaves few collections, hence few finalizer runs.
+# Under Mono the program's second UI thread (the wait window, FormAguarde) now and then deadlocks
+# with the main thread on their shared X connection, and libgdiplus can corrupt memory when two
+# threads lay out text or a finalizer frees a font while another thread makes one: seen in a few
+# runs of a hundred here. So a run that fails is run once more from a fresh folder, and both
+# results are printed; a test that really fails fails twice. A run that hangs is stopped after
+# 5 minutes with Mono's thread dump. A nursery large enough for the whole run leaves few
+# collections, hence few finalizer runs.
 set -uo pipefail
 source "$(dirname "$0")/substitutos.sh"
 cd "$RAIZ"

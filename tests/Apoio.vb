@@ -69,8 +69,7 @@ Friend Module Apoio
     ''' </summary>
     Public Function FecharCaixas(acao As Action) As List(Of String)
         Dim vistas As New List(Of String)
-        Dim relogio As New Timer With {.Interval = 100}
-        AddHandler relogio.Tick,
+        ComUsuario(acao,
             Sub()
                 For Each tela As Form In Application.OpenForms.Cast(Of Form).ToList()
                     If tela.GetType().Name = "MessageBoxForm" AndAlso tela.Visible Then
@@ -80,28 +79,30 @@ Friend Module Apoio
                         tela.Close()
                     End If
                 Next
-            End Sub
-        relogio.Start()
-        Try
-            acao()
-        Finally
-            relogio.Stop()
-            relogio.Dispose()
-        End Try
+            End Sub)
         Return vistas
     End Function
 
     ''' <summary>Roda a ação, lê o texto do cupom (FormCupom) que ela mostrar e o fecha no Sair, como o usuário.</summary>
     Public Function LerCupom(acao As Action) As String
         Dim texto As String = Nothing
-        Dim relogio As New Timer With {.Interval = 100}
-        AddHandler relogio.Tick,
+        ComUsuario(acao,
             Sub()
                 For Each cupom In Application.OpenForms.OfType(Of FormCupom).Where(Function(f) f.Visible).ToList()
                     texto = cupom.txtCupomSat.Text
                     cupom.btnSair.PerformClick()
                 Next
-            End Sub
+            End Sub)
+        Return texto
+    End Function
+
+    ''' <summary>
+    ''' Roda a ação enquanto um temporizador faz, a cada 100 ms, o que o usuário faria nas janelas
+    ''' que ela abrir.
+    ''' </summary>
+    Public Sub ComUsuario(acao As Action, usuario As Action)
+        Dim relogio As New Timer With {.Interval = 100}
+        AddHandler relogio.Tick, Sub() usuario()
         relogio.Start()
         Try
             acao()
@@ -109,8 +110,7 @@ Friend Module Apoio
             relogio.Stop()
             relogio.Dispose()
         End Try
-        Return texto
-    End Function
+    End Sub
 
     ''' <summary>Deixa a fila de mensagens andar um pouco, como o tempo passa para o usuário.</summary>
     Public Sub Esperar(milissegundos As Integer)

@@ -215,8 +215,7 @@ Public Class DetalhesXmlTests
     ''' arquivo, digita o nome e clica Abrir; sem, cancela. Depois espera a tela voltar.
     ''' </summary>
     Private Sub Responder(acao As Action, Optional arquivo As String = Nothing)
-        Dim relogio As New Timer With {.Interval = 200}
-        AddHandler relogio.Tick,
+        ComUsuario(acao,
             Sub()
                 For Each janela In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "DialogForm" AndAlso f.Visible).ToList()
                     Dim nome = janela.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
@@ -227,13 +226,7 @@ Public Class DetalhesXmlTests
                         janela.DialogResult = DialogResult.Cancel
                     End If
                 Next
-            End Sub
-        relogio.Start()
-        Try
-            acao()
-        Finally
-            relogio.Dispose()
-        End Try
+            End Sub)
         AguardarTela(Telas.FormDetalhesXML)
     End Sub
 

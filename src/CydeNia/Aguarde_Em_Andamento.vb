@@ -7,9 +7,9 @@ Module Aguarde_Em_Andamento
     Public Sub Iniciar_Espera()
         Try
 
-            ' Starts a wait thread only when no FormAguarde is open, nor about to open (its thread
-            ' still running), so repeated calls don't stack dialogs.
-            If (Esperar Is Nothing OrElse Not Esperar.IsAlive) AndAlso Application.OpenForms().OfType(Of FormAguarde).Count() <= 0 Then
+            ' Starts a wait thread only when the last one has ended (its FormAguarde closed), so
+            ' repeated calls don't stack dialogs, also when they come before the window opens.
+            If Esperar Is Nothing OrElse Not Esperar.IsAlive Then
                 ' Cleared before the thread starts, so an old "Fechar" isn't read by the new
                 ' dialog and a Finalizar_espera that comes first isn't undone by it.
                 Fechar_Form_Aguarde = ""
