@@ -75,14 +75,15 @@ Public Class DetalhesXmlTests
         Dim tela = AbrirTela()
         tela.TabControl1.SelectedTab = tela.TabPage3
         tela.txtLocalSalvarXmlSeparado.Text = Path.Combine(Path.GetTempPath(), "lote" & Guid.NewGuid().ToString("N"))
-        Dim k1 = Chave("000601", "140601"), k2 = Chave("000602", "140602"), k3 = Chave("000603", "140603")
-        ' A venda 601 já está no banco; a 602 e seu cancelamento (603) não.
+        Dim k1 = Chave("000601", "140601"), k2 = Chave("000602", "140602"), k3 = Chave("000603", "140603"), k4 = Chave("000604", "140604")
+        ' A venda 601 já está no banco; a 602, seu cancelamento (603) e a 604, emitida às 00:05:12, não.
         Executar("insert into tblRetornoSatXml (NumeroExtrato, ChaveConsulta, ValorCupom, XmlRetorno, Situacao, DataConfirmacao, DataHoraAtualizacao) values ('000601', @p0, '10.0', @p1, 'Confirmada', '2019-07-01', '2019-07-01 08:30:00')",
                  "CFe" & k1, Venda(k1, "000601", "20190701", "083000", "10.00"))
         Dim lote = NovoArquivo("lote", ".txt", "<envCFe><LoteCFe>" & Venda(k1, "000601", "20190701", "083000", "10.00") &
-            Venda(k2, "000602", "20190701", "141500", "7.90") & Cancelamento(k3, k2, "000603", "20190701", "141600", "7.90") & "</LoteCFe></envCFe>")
+            Venda(k2, "000602", "20190701", "141500", "7.90") & Cancelamento(k3, k2, "000603", "20190701", "005900", "7.90") &
+            Venda(k4, "000604", "20190701", "000512", "3.00") & "</LoteCFe></envCFe>")
         Responder(Sub() BotaoSelecionar(tela).PerformClick(), lote)
-        Assert.Equal({"1", "1"}, {tela.lblQtdNEncontradoBD.Text, tela.lblCancNencBD.Text})
+        Assert.Equal({"2", "1"}, {tela.lblQtdNEncontradoBD.Text, tela.lblCancNencBD.Text})
 
         Dim caixas = FecharCaixas(Sub() tela.btnSalvarEmBD.PerformClick())
         AguardarTela(tela)
@@ -90,10 +91,11 @@ Public Class DetalhesXmlTests
         AguardarTela(tela)
 
         Assert.Equal({"Xml Cancelamento incluido com sucesso!"}, caixas)
-        Dim vendas = Consultar("select NumeroExtrato, ValorCupom, DataConfirmacao, DataHoraAtualizacao from tblRetornoSatXml where ChaveConsulta in (@p0, @p1) order by NumeroExtrato", "CFe" & k1, "CFe" & k2)
-        Assert.Equal(2, vendas.Rows.Count)
+        Dim vendas = Consultar("select NumeroExtrato, ValorCupom, DataConfirmacao, DataHoraAtualizacao from tblRetornoSatXml where ChaveConsulta in (@p0, @p1, @p2) order by NumeroExtrato", "CFe" & k1, "CFe" & k2, "CFe" & k4)
+        Assert.Equal(3, vendas.Rows.Count)
         Assert.Equal({602, "7.9", New Date(2019, 7, 1), New Date(2019, 7, 1, 14, 15, 0)}, vendas.Rows(1).ItemArray)
-        Assert.Equal(1, Consultar("select NumeroExtrato from tblCancelamentoSatXml where ChaveConsulta = @p0", "CFe" & k3).Rows.Count)
+        Assert.Equal(New Date(2019, 7, 1, 0, 5, 12), vendas.Rows(2)("DataHoraAtualizacao"))
+        Assert.Equal({New Date(2019, 7, 1, 0, 59, 0)}, Consultar("select DataHoraAtualizacao from tblCancelamentoSatXml where ChaveConsulta = @p0", "CFe" & k3).Rows.Cast(Of DataRow).Select(Function(r) CDate(r(0))))
 
         ' Separado de novo, o lote já está todo no banco.
         Responder(Sub() BotaoSelecionar(tela).PerformClick(), lote)

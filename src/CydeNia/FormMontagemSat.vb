@@ -113,10 +113,10 @@ Public Class FormMontagemSat
 
             Dim dataAposConverter As String
 
-            ' hEmi is stored in an Int32, so its leading zeros are lost, and "##" fills digits
-            ' from the right. "093015" becomes 93015 and prints as "9:30:15". Text that is not
+            ' hEmi is stored in an Int32, so its leading zeros are lost; "00" puts them back.
+            ' "093015" becomes 93015 and prints as "09:30:15". Text that is not
             ' numeric throws when it is assigned to hora.
-            dataAposConverter = dia & "/" & mes & "/" & ano & "  -  " & hora.ToString("##:##:##")
+            dataAposConverter = dia & "/" & mes & "/" & ano & "  -  " & hora.ToString("00:00:00")
 
             Dim DataDoSat As New System.Windows.Forms.ListViewItem
             DataDoSat.Text = " "
@@ -249,7 +249,7 @@ Public Class FormMontagemSat
 
         Dim dataAposConverter As String
 
-        dataAposConverter = dia & "/" & mes & "/" & ano & "  -  " & hora.ToString("##:##:##")
+        dataAposConverter = dia & "/" & mes & "/" & ano & "  -  " & hora.ToString("00:00:00")
 
 
         Dim linhas As Integer = lstTelaVenda.Items.Count
@@ -566,7 +566,7 @@ Public Class FormMontagemSat
             Dim dia As String
             dia = cupomData.Substring(6, 2)
 
-            dataAposConverter = dia & "/" & mes & "/" & ano & "  -  " & hora.ToString("##:##:##")
+            dataAposConverter = dia & "/" & mes & "/" & ano & "  -  " & hora.ToString("00:00:00")
 
         Next
 

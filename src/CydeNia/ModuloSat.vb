@@ -303,8 +303,8 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                         Dim DataHoraFinal = DataFinal & " " & HoraFinal
 
                         'Atualiza data sistema
-                        DateAndTime.Today = codigoDeRetornoSefaz
-                        DateAndTime.TimeOfDay = codigoDeRetornoSefaz
+                        DateAndTime.Today = DataFinal
+                        DateAndTime.TimeOfDay = HoraFinal
 
                     End If
 

@@ -105,7 +105,7 @@ Module Salvar_Xml_Cancelamento
             Dim AnoCupom As String = Data_Emi.Substring(0, 4)
             Dim MesCupom As String = Data_Emi.Substring(4, 2)
             Dim DiaCupom As String = Data_Emi.Substring(6, 2)
-            DataHoraCompleta = AnoCupom & MesCupom & DiaCupom & " " & Hora_Emi.ToString("##:##:##")
+            DataHoraCompleta = AnoCupom & MesCupom & DiaCupom & " " & Hora_Emi.ToString("00:00:00")
             DataData = AnoCupom & "-" & MesCupom & "-" & DiaCupom
         End If
         If codigoVenda = "" Then

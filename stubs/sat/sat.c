@@ -48,8 +48,10 @@ static char *rbuf_get(void)
         munmap(p, RBUF_SIZE); /* an old kernel took the address as a mere hint */
         p = MAP_FAILED;
     }
+#ifdef MAP_32BIT /* x86 only */
     if (p == MAP_FAILED)
         p = mmap(NULL, RBUF_SIZE, PROT_READ | PROT_WRITE, fl | MAP_32BIT, -1, 0);
+#endif
     if (p == MAP_FAILED) {
         fprintf(stderr, "libsat: no reply buffer below 2 GiB: %s\n", strerror(errno));
         return NULL;
