@@ -2,11 +2,11 @@
 # Builds the program and its tests, starts the stand-ins in a fresh folder and runs the tests
 # under Mono (needs DISPLAY: an X server such as Xvfb).
 #
-# Under Mono the program's second UI thread (the wait window, FormAguarde) now and then deadlocks
-# with the main thread on their shared X connection, and libgdiplus can corrupt memory when two
-# threads lay out text or a finalizer frees a font while another thread makes one: seen in a few
-# runs of a hundred here. So a run that fails is run once more from a fresh folder, and both
-# results are printed; a test that really fails fails twice. A run that hangs is stopped after
+# Under Mono, libgdiplus can corrupt memory when two threads lay out text (the cycle's thread makes
+# windows of its own) or a finalizer frees a font while another thread makes one, and user.config
+# can be read empty while another thread saves the settings: each seen about once in forty runs
+# here. So a run that fails is run once more from a fresh folder, and both results are printed; a
+# test that really fails fails twice. A run that hangs is stopped after
 # 5 minutes with Mono's thread dump. A nursery large enough for the whole run leaves few
 # collections, hence few finalizer runs.
 set -uo pipefail

@@ -64,15 +64,15 @@ Friend Module Apoio
     End Function
 
     ''' <summary>
-    ''' Roda a ação fechando cada caixa de mensagem que ela abrir (botão padrão, como um usuário)
-    ''' e devolve o texto das caixas, em ordem.
+    ''' Roda a ação fechando cada caixa de mensagem que ela abrir (botão padrão, como um usuário,
+    ''' que só clica numa caixa habilitada) e devolve o texto das caixas, em ordem.
     ''' </summary>
     Public Function FecharCaixas(acao As Action) As List(Of String)
         Dim vistas As New List(Of String)
         ComUsuario(acao,
             Sub()
                 For Each tela As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If tela.GetType().Name = "MessageBoxForm" AndAlso tela.Visible Then
+                    If tela.GetType().Name = "MessageBoxForm" AndAlso tela.Visible AndAlso tela.Enabled Then
                         Dim campo = tela.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                         vistas.Add(CStr(campo?.GetValue(tela)))
                         tela.DialogResult = DialogResult.OK

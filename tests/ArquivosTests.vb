@@ -83,11 +83,6 @@ Public Class ArquivosTests
         Try
             tela.cbxSituacao.Text = "Todas"
             tela.btnProcessoCompleto.PerformClick()
-            ' A janela Aguarde confere o pedido de fechar uma vez por segundo.
-            Dim limite = Now.AddSeconds(15)
-            Do
-                Esperar(200)
-            Loop While Application.OpenForms.OfType(Of FormAguarde)().Any() AndAlso Now < limite
             Assert.Empty(Application.OpenForms.OfType(Of FormAguarde)())
 
             Dim esperados = {"CFeCancelamento.xml", "CFePrimeiroDia.xml", "CFeUltimoDia.xml"}

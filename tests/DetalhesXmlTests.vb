@@ -86,9 +86,9 @@ Public Class DetalhesXmlTests
         Assert.Equal({"2", "1"}, {tela.lblQtdNEncontradoBD.Text, tela.lblCancNencBD.Text})
 
         Dim caixas = FecharCaixas(Sub() tela.btnSalvarEmBD.PerformClick())
-        AguardarTela(tela)
+        SemAguarde(tela)
         caixas.AddRange(FecharCaixas(Sub() tela.btnSalvarEmBD.PerformClick()))
-        AguardarTela(tela)
+        SemAguarde(tela)
 
         Assert.Equal({"Xml Cancelamento incluido com sucesso!"}, caixas)
         Dim vendas = Consultar("select NumeroExtrato, ValorCupom, DataConfirmacao, DataHoraAtualizacao from tblRetornoSatXml where ChaveConsulta in (@p0, @p1, @p2) order by NumeroExtrato", "CFe" & k1, "CFe" & k2, "CFe" & k4)
@@ -124,10 +124,10 @@ Public Class DetalhesXmlTests
         tela.ckbXmlTodos.Checked = False : tela.ckbXmlVenda.Checked = False : tela.ckbXmlCancelado.Checked = False
         Assert.Equal({"Selecione: Todos(Venda e cancelado) ou Venda ou Cancelado. Automaticamente será selecionado Todos!"}, FecharCaixas(Sub() tela.btnBuscarXmlBD.PerformClick()))
         Assert.True(tela.ckbXmlTodos.Checked)
-        AguardarTela(tela)
+        SemAguarde(tela)
 
         tela.btnBuscarXmlBD.PerformClick()
-        AguardarTela(tela)
+        SemAguarde(tela)
 
         Assert.Equal(chaves.Concat({kc}).Select(Function(k) "CFe" & k), Coluna(tela.lstXmlBD, 1))
         Assert.Equal({"3", "37,50", "1", "12,50"}, {tela.lblQtdVenda.Text, tela.lblVlrVenda.Text, tela.lblQtdCancelamento.Text, tela.lblVlrCancelamento.Text})
@@ -181,17 +181,13 @@ Public Class DetalhesXmlTests
         Telas.Form1.localXml()
         Dim tela = Telas.FormDetalhesXML
         tela.Show()
-        AguardarTela(tela)
         Return tela
     End Function
 
-    ''' <summary>A janela "Aguarde" desabilita as telas até fechar, até um segundo depois.</summary>
-    Private Sub AguardarTela(tela As Form)
-        Dim limite = Now.AddSeconds(10)
-        Esperar(50)
-        While Not tela.Enabled AndAlso Now < limite
-            Esperar(100)
-        End While
+    ''' <summary>O trabalho terminou sem deixar a janela "Aguarde" aberta, e a tela responde.</summary>
+    Private Sub SemAguarde(tela As Form)
+        Assert.Empty(Application.OpenForms.OfType(Of FormAguarde)())
+        Assert.True(tela.Enabled)
     End Sub
 
     Private Function BotaoSelecionar(tela As FormDetalhesXML) As Button
@@ -214,7 +210,7 @@ Public Class DetalhesXmlTests
 
     ''' <summary>
     ''' Roda a ação respondendo às janelas de escolha que ela abrir, como um usuário: com um
-    ''' arquivo, digita o nome e clica Abrir; sem, cancela. Depois espera a tela voltar.
+    ''' arquivo, digita o nome e clica Abrir; sem, cancela.
     ''' </summary>
     Private Sub Responder(acao As Action, Optional arquivo As String = Nothing)
         ComUsuario(acao,
@@ -229,7 +225,7 @@ Public Class DetalhesXmlTests
                     End If
                 Next
             End Sub)
-        AguardarTela(Telas.FormDetalhesXML)
+        SemAguarde(Telas.FormDetalhesXML)
     End Sub
 
     ' Dados: CF-e no leiaute do SAT (como o substituto do aparelho os emite), reduzidos.

@@ -63,6 +63,7 @@ Public Class EmailTests
         Dim antes = Mensagens()
 
         NoCiclo(Sub() consultar_Envios_Arquivo_Sat())
+        Assert.Empty(Application.OpenForms.OfType(Of FormAguarde)())
 
         Dim novas = Mensagens().Except(antes).ToArray()
         Assert.Single(novas)

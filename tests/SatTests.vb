@@ -299,16 +299,9 @@ Public Class SatTests
         Dim pelaExportacao = VendaPendente(tela, "Café")
         VerificarSatEmitidoENaoSalvoBanco(Today, Today)
         ' A recuperação abre a tela de espera, que a exportação fecha depois.
-        Dim aguardando = Function() Application.OpenForms.OfType(Of FormAguarde).Any()
-        Dim limite = Now.AddSeconds(5)
-        While Not aguardando() AndAlso Now < limite
-            Esperar(50)
-        End While
+        Assert.Single(Application.OpenForms.OfType(Of FormAguarde))
         Aguarde_Em_Andamento.Finalizar_espera()
-        limite = Now.AddSeconds(5)
-        While aguardando() AndAlso Now < limite
-            Esperar(50)
-        End While
+        Assert.Empty(Application.OpenForms.OfType(Of FormAguarde))
         AssertGuardada(pelaExportacao, "Café")
     End Sub
 
