@@ -6,9 +6,9 @@
 # windows of its own) or a finalizer frees a font while another thread makes one, and user.config
 # can be read empty while another thread saves the settings: each seen once in some seventy runs
 # here. So a run that fails is run once more from a fresh folder, and both results are printed; a
-# test that really fails fails twice. A run that hangs is stopped after
-# 5 minutes with Mono's thread dump. A nursery large enough for the whole run leaves few
-# collections, hence few finalizer runs.
+# test that really fails fails twice. A run that hangs is stopped after 5 minutes with Mono's
+# thread dump. A nursery large enough for the whole run leaves few collections, hence few
+# finalizer runs.
 set -uo pipefail
 source "$(dirname "$0")/substitutos.sh"
 cd "$RAIZ"
