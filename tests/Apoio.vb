@@ -112,6 +112,31 @@ Friend Module Apoio
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Roda a ação sem acesso ao banco (a senha das configurações não é mais a do servidor, que
+    ''' recusa a conexão) e depois devolve a senha.
+    ''' </summary>
+    Public Sub SemBanco(acao As Action)
+        Dim senha = Config.Sat_Senha_Banco
+        Config.Sat_Senha_Banco = "senha antiga"
+        Try
+            acao()
+        Finally
+            Config.Sat_Senha_Banco = senha
+        End Try
+    End Sub
+
+    ''' <summary>Roda a ação como num computador com outra cultura (separador decimal, datas).</summary>
+    Public Sub NaCultura(nome As String, acao As Action)
+        Dim antes = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(nome)
+        Try
+            acao()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = antes
+        End Try
+    End Sub
+
     ''' <summary>Deixa a fila de mensagens andar um pouco, como o tempo passa para o usuário.</summary>
     Public Sub Esperar(milissegundos As Integer)
         Dim fim = Now.AddMilliseconds(milissegundos)

@@ -90,6 +90,23 @@ Public Class ArquivosTests
             Using zip = ZipFile.Read(Path.Combine(pasta, nomeMes & ".zip"))
                 Assert.Equal(esperados, zip.Entries.Select(Function(e) e.FileName).OrderBy(Function(n) n))
             End Using
+
+            ' Limpar deixa as situações para escolher. Refeito o mês sem o cancelamento, que saiu do
+            ' banco, o ZIP leva só o que esta exportação achou.
+            tela.btnLimpar.PerformClick()
+            tela.cbxSituacao.SelectedIndex = tela.cbxSituacao.Items.IndexOf("Todas")
+            tela.dtpInicio.Value = Today
+            Executar("delete from tblCancelamentoSatXml where ChaveConsulta = 'CFeCancelamento'")
+            tela.btnProcessoCompleto.PerformClick()
+            Dim restantes = {"CFePrimeiroDia.xml", "CFeUltimoDia.xml"}
+            Using zip = ZipFile.Read(Path.Combine(pasta, nomeMes & ".zip"))
+                Assert.Equal(restantes, zip.Entries.Select(Function(e) e.FileName).OrderBy(Function(n) n))
+            End Using
+
+            ' Seleção automática: os XML da pasta do mês da data inicial.
+            Dim antes = tela.lbArquivos.Items.Count
+            CType(tela.Controls.Find("btnSelecionarAutomatico", True)(0), Button).PerformClick()
+            Assert.Equal(restantes, tela.lbArquivos.Items.Cast(Of String).Skip(antes).Select(Function(f) f.Substring(f.LastIndexOfAny({"\"c, "/"c}) + 1)).OrderBy(Function(n) n))
         Finally
             tela.Dispose()
         End Try

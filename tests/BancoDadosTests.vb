@@ -171,6 +171,28 @@ Public Class BancoDadosTests
     End Sub
 
     <Fact>
+    Sub Inicio_com_o_SQL_Server_fora_do_ar_mostra_o_aviso()
+        Dim antes = Guardar()
+        Dim aviso As String = Nothing
+        Try
+            SemBanco(Sub()
+                         Dim tela = NovaForm1()
+                         ComUsuario(Sub() tela.iniciar(),
+                             Sub()
+                                 For Each alerta In Application.OpenForms.OfType(Of ResultadoMensagem)().Where(Function(f) f.Visible).ToList()
+                                     aviso = alerta.txtTela.Text
+                                     alerta.btnNao.PerformClick()
+                                 Next
+                             End Sub)
+                     End Sub)
+        Finally
+            Telas.Form1 = Nothing
+            Restaurar(antes)
+        End Try
+        Assert.StartsWith("O Microsoft SQL Server não iniciou ao iniciar o Windows.", aviso)
+    End Sub
+
+    <Fact>
     Sub Salvar_torna_monitorados_so_os_PDVs_marcados()
         Dim tela = NovaForm1()
         Dim antes = Guardar()
@@ -280,6 +302,14 @@ Public Class BancoDadosTests
         Dim tela = Telas.Configuracao
         tela.Show()
         Try
+            ' O código do e-mail aceita algarismos, vírgula e Backspace; letras não.
+            Dim recusada = Function(tecla As Char)
+                               Dim evento As New KeyPressEventArgs(tecla)
+                               GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tela.txtCodEmail, {evento})
+                               Return evento.Handled
+                           End Function
+            Assert.Equal({False, False, False, True}, {"5"c, ChrW(8), ","c, "a"c}.Select(recusada).ToArray())
+
             tela.TabControl1.SelectedTab = tela.TabPage2
             For Each email In {"arquivofiscal@loja.test", "vendas@loja.test"}
                 tela.txtEmail.Text = email
@@ -296,6 +326,14 @@ Public Class BancoDadosTests
             Envio_de_Email.EmailRemetenteII = ""
             tela.selecionarEmailXML()
             Assert.Equal("arquivofiscal@loja.test", Envio_de_Email.EmailRemetenteII)
+
+            ' Reaberta, a tela lista cada e-mail uma vez, também depois de o envio mensal prepará-la.
+            tela.Dispose()
+            tela = Telas.Configuracao
+            tela.Show()
+            FecharCaixas(Sub() tela.iniciarFuncoes())
+            Assert.Equal({"1|arquivofiscal@loja.test|localhost|2525|", "2|vendas@loja.test|localhost|2525|"},
+                         tela.lstEmails.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(c) c.Text))).ToArray())
         Finally
             tela.Dispose()
         End Try

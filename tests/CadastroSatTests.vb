@@ -51,6 +51,8 @@ Public Class CadastroSatTests
                          FecharCaixas(Sub() tela.btnSalvar.PerformClick()).ToArray())
             Assert.False(tela.cbxUsarSat.Checked)
             Assert.Equal("2", Valor("select count(*) from tblSat"))
+            ' A consulta do SAT em uso devolve sua conexão (uma por gravação, que o pool não recupera).
+            Assert.Equal(ConnectionState.Closed, CType(GetType(FormCadastroSat).GetField("con_Sat", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(tela), SqlClient.SqlConnection).State)
             Assert.Empty(FecharCaixas(Sub() tela.btnSalvar.PerformClick()))
             Assert.Equal("3|SAT C|333|Sefaz|",
                          Linhas(Consultar("select Codigo, NomeSat, NumeroSerie, Fabricante, NomeComputador from tblSat where NomeSat = 'SAT C'"))(0))
@@ -62,6 +64,20 @@ Public Class CadastroSatTests
             Assert.True(tela.cbxUsarSat.Checked)
         Finally
             tela.Dispose()
+        End Try
+
+        ' Sem o banco a tela abre e se recarrega (como depois de gravar) com a lista vazia e a
+        ' falha registrada.
+        Try
+            SemBanco(Sub()
+                         Using semBanco As New FormCadastroSat
+                             semBanco.Show()
+                             semBanco.iniciar()
+                             Assert.Empty(semBanco.lstSat.Items)
+                         End Using
+                     End Sub)
+            Assert.Contains("carregar_Sat_Cadastrado", Config.Sat_Ultima_Falha)
+        Finally
             Telas.Form1 = Nothing
         End Try
     End Sub

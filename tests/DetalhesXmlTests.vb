@@ -68,6 +68,16 @@ Public Class DetalhesXmlTests
         Assert.Equal({"Xml Cancelamento incluido com sucesso!"}, caixas)
         Assert.Equal(1, Consultar("select ChaveConsulta from tblCancelamentoSatXml where ChaveConsulta = @p0", "CFe" & kc).Rows.Count)
         Assert.Equal(0, Consultar("select ChaveConsulta from tblRetornoSatXml where ChaveConsulta = @p0", "CFe" & kc).Rows.Count)
+
+        ' Num computador com ponto decimal, venda e cancelamento guardam o mesmo valor.
+        Dim kv2 = Chave("000303", "130303"), kc2 = Chave("000304", "130304")
+        FecharCaixas(Sub() NaCultura("en-US",
+            Sub()
+                Importar_Xml_ParaSistema.Importar_Xml(Venda(kv2, "000303", "20190901", "101500", "7.90"))
+                Importar_Xml_ParaSistema.Importar_Xml(Cancelamento(kc2, kv2, "000304", "20190901", "102000", "7.90"))
+            End Sub))
+        Assert.Equal("7.9", Consultar("select ValorCupom from tblRetornoSatXml where ChaveConsulta = @p0", "CFe" & kv2).Rows(0)(0))
+        Assert.Equal("7.9", Consultar("select ValorCupom from tblCancelamentoSatXml where ChaveConsulta = @p0", "CFe" & kc2).Rows(0)(0))
     End Sub
 
     <Fact>

@@ -90,6 +90,19 @@ Public Class EmailTests
         Assert.Equal(antes, Mensagens().Length)
         Assert.False(File.Exists(Registro))
 
+        ' Destinatário com uma entrada vazia (vírgula sobrando): a falha aparece e fica registrada.
+        PrepararMesPassado(Environment.GetEnvironmentVariable("SAT_SMTP_SENHA"), True)
+        Executar("update tblDadosEmpresa set EmailContador = @p0 where CodigoEmpresa = '1'", Contador & ",")
+        Config.Sat_Ultima_Falha = ""
+        NoCiclo(Sub()
+                    consultar_Envios_Arquivo_Sat()
+                    situacao = Telas.Configuracao.lblStatusEnvio.Text
+                End Sub)
+        Assert.Equal("Falha ao enviar E-mail", situacao)
+        Assert.Contains("EnviarEmailArquivosFiscaisSat", Config.Sat_Ultima_Falha)
+        Assert.Equal(antes, Mensagens().Length)
+        Assert.False(File.Exists(Registro))
+
         ' Contador sem e-mail: o programa avisa e não manda.
         PrepararMesPassado(Environment.GetEnvironmentVariable("SAT_SMTP_SENHA"), True)
         Executar("update tblDadosEmpresa set EmailContador = '' where CodigoEmpresa = '1'")

@@ -165,6 +165,13 @@ Public Class SatTests
         Assert.Equal("Falha", linha("Sat"))
         Assert.Equal(0, CInt(linha("ContadorEnvio")))
         Assert.Equal("0", Valor("select count(*) from tblRetornoSatXml where CodigoVenda = @p0", recusada))
+
+        ' Antes de cada envio o programa consulta as respostas da venda; cada consulta devolve a
+        ' sua conexão, e o dia de mais de cem vendas segue indo ao SAT.
+        Dim nova = NovoCodigo()
+        For i = 1 To 120
+            Assert.True(BuscarSatMensagem(nova), "consulta " & i)
+        Next
     End Sub
 
     ' ---------------------------------------------------------------- trabalho 7
@@ -180,8 +187,11 @@ Public Class SatTests
         Dim original = If(File.Exists(config), File.ReadAllText(config), Nothing)
         File.WriteAllText(config, original & vbLf & "xNome=PADARIA SÃO JOÃO LTDA" & vbLf)
         Try
+            ' A venda antiga sai num computador com ponto decimal: o valor guardado é o mesmo.
+            NaCultura("en-US", Sub() EnviarDadosVend(antiga, Valor("select xmlGerado from tblGeradoXmlVenda where CodigoVenda = @p0", antiga), "", tela.lblFabricante.Text))
+            Assert.Equal("6.5", Valor("select ValorCupom from tblRetornoSatXml where CodigoVenda = @p0", antiga))
+            EnviarDadosVend(ultima, Valor("select xmlGerado from tblGeradoXmlVenda where CodigoVenda = @p0", ultima), "", tela.lblFabricante.Text)
             For Each codigo In {antiga, ultima}
-                EnviarDadosVend(codigo, Valor("select xmlGerado from tblGeradoXmlVenda where CodigoVenda = @p0", codigo), "", tela.lblFabricante.Text)
                 Executar("insert into tblProdVendido (CodigoVenda, Situacao) values (@p0, 'Vendido')", codigo)
                 Executar("insert into tblRecebimento (CodigoVenda, Situacao) values (@p0, 'Recebido')", codigo)
             Next
@@ -267,6 +277,9 @@ Public Class SatTests
     Sub XML_Pendente_lista_as_emitidas_sem_XML_e_as_guarda_com_duplo_clique_e_Atualizar()
         Dim tela = Preparar()
         Dim clicada = VendaPendente(tela, "Pão de queijo")
+        ' Uma resposta 06000 que não se lê (campos a menos) fica antes da que Atualizar guarda.
+        Dim ilegivel = NovoCodigo()
+        Executar("insert into tblSatMansagemRetorno (CodigoVenda, RetornoSat, NomeSat, NomePc, DataHoraAtualizacao) values (@p0, '123|06000|0000|Emitido com sucesso', 'Sefaz', 'PC', GETDATE())", ilegivel)
         Dim atualizada = VendaPendente(tela, "Café")
         Dim pendentes = Telas.FormXMLSatPendente
         pendentes.Show()
@@ -284,19 +297,43 @@ Public Class SatTests
             Assert.Equal("Exportado xml para retorno sat!", pendentes.txtTela.Text)
             pendentes.btnBuscar.PerformClick()
             Assert.DoesNotContain(pendentes.lstXMLPendentes.Items.Cast(Of ListViewItem), Function(i) i.Text = clicada OrElse i.Text = atualizada)
+            ' O duplo clique na ilegível só registra a falha.
+            pendentes.lstXMLPendentes.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = ilegivel).Selected = True
+            GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pendentes.lstXMLPendentes, {EventArgs.Empty})
+            Assert.Contains("Ler_Lote_XML " & ilegivel, Config.Sat_Ultima_Falha)
         Finally
             pendentes.Close()
+            Executar("delete from tblSatMansagemRetorno where CodigoVenda = @p0", ilegivel)
         End Try
+
+        ' Sem o banco a tela abre e busca sem nada listar, e a falha fica registrada.
+        SemBanco(Sub()
+                     Using semBanco As New FormXMLSatPendente
+                         semBanco.Show()
+                         semBanco.btnBuscar.PerformClick()
+                         Assert.Empty(semBanco.lstXMLPendentes.Items)
+                     End Using
+                 End Sub)
+        Assert.Contains("CarregarListaSatPendente", Config.Sat_Ultima_Falha)
     End Sub
 
     <Fact>
     Sub Ciclo_e_exportacao_recuperam_sozinhos_as_emitidas_sem_XML()
         Dim tela = Preparar()
+        ' Uma resposta 06000 que não se lê vem antes: o ciclo a registra e segue.
+        Dim ilegivel = NovoCodigo()
+        Executar("insert into tblSatMansagemRetorno (CodigoVenda, RetornoSat, NomeSat, NomePc, DataHoraAtualizacao) values (@p0, '123|06000|0000|Emitido com sucesso', 'Sefaz', 'PC', GETDATE())", ilegivel)
         Dim peloCiclo = VendaPendente(tela, "Pão de queijo")
-        Passada(tela)
+        Try
+            Passada(tela)
+        Finally
+            Executar("delete from tblSatMansagemRetorno where CodigoVenda = @p0", ilegivel)
+        End Try
         AssertGuardada(peloCiclo, "Pão de queijo")
 
+        ' A venda gerada sem Cpf_Cnpj (nulo) também é recuperada.
         Dim pelaExportacao = VendaPendente(tela, "Café")
+        Executar("update tblGeradoXmlVenda set Cpf_Cnpj = NULL where CodigoVenda = @p0", pelaExportacao)
         VerificarSatEmitidoENaoSalvoBanco(Today, Today)
         ' A recuperação abre a tela de espera, que a exportação fecha depois.
         Assert.Single(Application.OpenForms.OfType(Of FormAguarde))
@@ -338,7 +375,9 @@ Public Class SatTests
     <Fact>
     Sub Cupom_da_venda_lista_itens_totais_e_chave_e_o_do_cancelamento_total_e_chave()
         Dim tela = Preparar()
-        Dim codigo = InserirVenda(Terminal1, XmlVenda("Pão de queijo", "Café"))
+        ' O consumidor se identifica pelo CPF, e cada item traz seus tributos aproximados (Lei 12.741).
+        Dim xml = XmlVenda("Pão de queijo", "Café").Replace("<dest/>", "<dest><CPF>52998224725</CPF></dest>").Replace("<imposto>", "<imposto><vItem12741>1.50</vItem12741>")
+        Dim codigo = InserirVenda(Terminal1, xml)
         EnviarDadosVend(codigo, Valor("select xmlGerado from tblGeradoXmlVenda where CodigoVenda = @p0", codigo), "", tela.lblFabricante.Text)
         Dim venda = Consultar("select ChaveConsulta, XmlRetorno from tblRetornoSatXml where CodigoVenda = @p0", codigo).Rows(0)
 
@@ -355,6 +394,7 @@ Public Class SatTests
         Assert.Contains("Café", cupom)
         Assert.Matches("TOTAL A Receber R\$\s+13\.00", cupom)
         Assert.Matches("Troco R\$\s+37\.00", cupom)
+        Assert.Contains("Valor aproximado dos tributos do CF-e-SAT - Lei 12.741/12    R$ 3.00", cupom)
         Assert.EndsWith(CStr(venda("ChaveConsulta")), cupom.TrimEnd())
 
         CancelarVendaSat("61", codigo, "", venda("ChaveConsulta"), tela.lblFabricante.Text)
@@ -364,6 +404,7 @@ Public Class SatTests
         Assert.Equal(File.ReadAllText(Path.Combine(impressoes, "SatCancelRetorno.txt")), cupom)
         Assert.Contains("CANCELAMENTO", cupom)
         Assert.Contains("TOTAL: 13.00", cupom)
+        Assert.Contains("CPF/CNPJ do Consumidor: 52998224725", cupom)
         Assert.EndsWith(CStr(canc("ChaveConsulta")), cupom.TrimEnd())
     End Sub
 

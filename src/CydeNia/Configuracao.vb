@@ -61,6 +61,7 @@ Public Class Configuracao
 
         Try
             cbxSelecionarEmail.Items.Clear()
+            lstEmails.Items.Clear()
             ' Connect Timeout=3 limits Open to three seconds, so an unreachable server fails
             ' quickly. vbCrLf is inserted between the key/value pairs.
             Dim Tconsultar = New SqlConnection("server = " & My.Settings.Sat_Local_Servidor & vbCrLf &
@@ -83,8 +84,7 @@ Public Class Configuracao
                 Consultar_Status_Sat.Ultima_Fala_Sat("Erro função listaEmail: " & Ex.ToString & "", "Configuracao")
             End Try
 
-            ' index addresses the item just added only while lstEmails starts empty. Only
-            ' cbxSelecionarEmail is cleared above.
+            ' Both lists are cleared above, so index addresses the item just added.
             Dim index As Integer = 0
             Dim item As New ListViewItem
 
@@ -619,7 +619,7 @@ INSERT INTO tblEmails
     End Sub
 
     Private Sub txtCodEmail_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtCodEmail.KeyPress
-        If "[^0-9,]".IndexOf(e.KeyChar) = -1 Then e.Handled = True
+        If System.Text.RegularExpressions.Regex.IsMatch(e.KeyChar, "[^0-9,\b]") Then e.Handled = True
 
     End Sub
 
@@ -682,7 +682,7 @@ INSERT INTO tblEmails
                 con.Open()
                 dr = Cmd.ExecuteReader
                 If Not dr.HasRows Then
-
+                    con.Dispose()
                     Return False
 
                 End If
@@ -734,7 +734,7 @@ INSERT INTO tblEmails
                     con.Open()
                     dr = Cmd.ExecuteReader
                     If Not dr.HasRows Then
-
+                        con.Dispose()
                         Return False
 
                     End If

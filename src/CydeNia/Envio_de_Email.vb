@@ -35,8 +35,11 @@ Module Envio_de_Email
     SenhaRemetente, HostRemetente, PortaRemetente, IdentificacaoRemetente,
     EmailDestino, AssuntoEmail, NomePessoaDestinatario, MensagemEmail, AssinaturaEmail)
 
-        ' Any exception before Send falls into the outer Catch and gives False without sending;
-        ' lblStatusEnvio is then left as it was.
+        ' Any exception before Send falls into the outer Catch, which logs it, shows the failure in
+        ' lblStatusEnvio and gives False without sending. The outer Finally releases the client and
+        ' the message with its attachments.
+        Dim Smtp As New System.Net.Mail.SmtpClient
+        Dim Mensagem As New System.Net.Mail.MailMessage
         Try
             ' EMAIL COM ANEXO ( OPCIONAL -  NECESSÁRIO PREENCHER ANEXO1 )
             '---------------------------------------------------------------------------
@@ -44,8 +47,6 @@ Module Envio_de_Email
             Configuracao.lstAnexos.Items.Add(ArquivoAnexo)
             ' Every item in lstAnexos is attached below, not only ArquivoAnexo, and nothing here
             ' clears the list, so files added by earlier calls go out again.
-            Dim Smtp As New System.Net.Mail.SmtpClient
-            Dim Mensagem As New System.Net.Mail.MailMessage
             Smtp.Credentials = New System.Net.NetworkCredential(EmailRemetente, SenhaRemetente.ToString)
             Smtp.Host = HostRemetente
             Smtp.Port = PortaRemetente
@@ -88,7 +89,13 @@ Module Envio_de_Email
                 Mensagem.Dispose()
             End Try
         Catch ex As Exception
+            Ultima_Fala_Sat("Erro função EnviarEmailArquivosFiscaisSat: " & ex.ToString() & "", "Envio_de_Email")
+            Configuracao.lblStatusEnvio.Text = "Falha ao enviar E-mail"
+            Configuracao.lblStatusEnvio.ForeColor = Color.Red
             Return False
+        Finally
+            Mensagem.Dispose()
+            Smtp.Dispose()
         End Try
         Return True
     End Function

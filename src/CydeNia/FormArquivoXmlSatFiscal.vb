@@ -30,7 +30,7 @@ Public Class FormArquivoXmlSatFiscal
     Public dataInicioAlter As String
     Public dataFimAlter As String
     ''' <summary>
-    ''' Never cleared while the form is open; everything added here is packed into the ZIP.
+    ''' Everything added here is packed into the ZIP. An export's folder listing replaces it.
     ''' </summary>
     Dim arquivos As New List(Of String)
     Dim contarArquivos As Integer = 0
@@ -287,6 +287,8 @@ Public Class FormArquivoXmlSatFiscal
                 con.Close()
             Catch ex As Exception
                 Consultar_Status_Sat.Ultima_Fala_Sat("Erro função ReimprimirXmlRetorno: " & ex.ToString & "", "FormArquivoXmlSatFiscal")
+            Finally
+                con.Dispose()
             End Try
 
 
@@ -318,9 +320,10 @@ Public Class FormArquivoXmlSatFiscal
 
             txtTelaImpressao.Text = "Busca realizada com sucesso!!! " & vbNewLine & vbNewLine & "Quantidades de arquivos encontrados" & vbNewLine & "e salvos= " & contarArquivos & " "
 
-            ' This lists every XML file in the folder, not only those saved now. The paths are
-            ' appended to lbArquivos and arquivos without clearing them first, so repeated runs
-            ' add the same paths again.
+            ' This lists every XML file in the folder, not only those saved now. The listing
+            ' replaces what lbArquivos and arquivos held, so a later run packs only its own folder.
+            lbArquivos.Items.Clear()
+            arquivos.Clear()
             Dim dirs() As String = Directory.GetFiles(txtPastaSalvar.Text, "*.xml")
 
             For Each dir As String In dirs
@@ -358,9 +361,8 @@ Public Class FormArquivoXmlSatFiscal
 
     End Function
     ''' <summary>
-    ''' Exports cancellation XML for the same date range into the same folder. Every error,
-    ''' including a failed query, is swallowed, so the caller cannot tell whether any cancellation
-    ''' was saved.
+    ''' Exports cancellation XML for the same date range into the same folder. A failed query or
+    ''' file is passed on to the caller, which logs it and fails the export.
     ''' </summary>
     Sub Salvar_Xml_Cancelamento()
 
@@ -406,7 +408,9 @@ Public Class FormArquivoXmlSatFiscal
                 con.Close()
 
             Catch ex As Exception
-
+                Throw
+            Finally
+                con.Dispose()
             End Try
 
             For contador = 0 To ds.Tables("tblCancelamentoSatXml").Rows.Count - 1
@@ -427,7 +431,7 @@ Public Class FormArquivoXmlSatFiscal
             Next
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -498,15 +502,15 @@ Public Class FormArquivoXmlSatFiscal
         Return False
     End Function
     ''' <summary>
-    ''' Removes the situation options themselves, so the combo stays empty for the rest of the
-    ''' form's life. The items in lbArquivos and the paths in arquivos are kept.
+    ''' Clears the chosen situation; the options stay. The items in lbArquivos and the paths in
+    ''' arquivos are kept.
     ''' </summary>
     Public Function limpar() 'limpar
         txtTelaImpressao.Text = ""
         txtPastaSalvar.Text = ""
         txtNomeArquivoZIP.Text = ""
         lbArquivos.Text = ""
-        cbxSituacao.Items.Clear()
+        cbxSituacao.SelectedIndex = -1
         cbxSituacao.Text = ""
         Return True
     End Function
@@ -672,8 +676,8 @@ Public Class FormArquivoXmlSatFiscal
                 ' The ZIP goes into the same folder as the XML files, so the next automatic run
                 ' for that month deletes it along with them.
                 Dim nomeArquivoZip As String = txtPastaSalvar.Text & "\" & txtNomeArquivoZIP.Text
-                ' Packs every path collected in arquivos. That list keeps growing from folder
-                ' listings and manual selections for the life of the form.
+                ' Packs every path collected in arquivos: the last export's folder listing and the
+                ' files selected after it.
                 ZipZap.CriarArquivoZip(arquivos, nomeArquivoZip)
                 txtTelaImpressao.Text = txtTelaImpressao.Text & vbNewLine & "Os arquivos selecionados forma compactados " & vbNewLine & " na pasta :" & vbNewLine & " " & nomeArquivoZip & ""
                 Return True
@@ -697,8 +701,10 @@ Public Class FormArquivoXmlSatFiscal
 
         Dim dirs() As String
 
-        ' Always reads one fixed month folder, regardless of the date pickers.
-        dirs = Directory.GetFiles("C:\Taltedex_\XMLSatVendas\Mes_5_de_2017", "*.xml")
+        ' Reads the folder of the start date's month, named as the export names it.
+        Dim pasta As String = "C:\Taltedex_\XMLSatVendas\Mes_" & dtpInicio.Value.Month & "_de_" & dtpInicio.Value.Year
+        If Not Directory.Exists(pasta) Then Exit Sub
+        dirs = Directory.GetFiles(pasta, "*.xml")
 
         For Each dir As String In dirs
             Dim namedir As String = dir

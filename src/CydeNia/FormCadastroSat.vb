@@ -93,6 +93,8 @@ Public Class FormCadastroSat
                    MsgBoxStyle.Information,
                    "Erro ao Conectar")
                 Return False
+            Finally
+                con_Sat.Dispose()
             End Try
         End If
 
@@ -215,7 +217,7 @@ Public Class FormCadastroSat
 
         strCmd_Sat = "select codigo, nomesat, NumeroSerie, Fabricante,SignAC, NomeComputador" & vbCrLf &
         "        from tblSat (NOLOCK) " & vbCrLf &
-        "        order by CONVERT(INT, CHARINDEX('-', Codigo) - 1)"
+        "        order by CONVERT(INT, LEFT(Codigo, CHARINDEX('-', Codigo + '-') - 1))"
 
         Dim conCarregarSat As New SqlConnection("server = " & Global.My.MySettings.Default.Sat_Local_Servidor & ";" &
                                          "database = " & Global.My.MySettings.Default.Sat_Nome_Banco & ";" & vbCrLf &
@@ -233,6 +235,8 @@ Public Class FormCadastroSat
             conCarregarSat.Close()
         Catch ex As Exception
             Ultima_Fala_Sat("Falha ao carregar_Sat_Cadastrado.", "formCadastroSat")
+            conCarregarSat.Dispose()
+            Exit Sub
         End Try
 
         Dim cont As Integer = 0

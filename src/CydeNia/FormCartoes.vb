@@ -27,6 +27,7 @@ Public Class FormCartoes
             SqlCon.Close()
         Catch ex As Exception
             Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Carregar_Cartoes.", "formCartoes")
+            SqlCon.Dispose()
             Return False
         End Try
         Contadora = 0

@@ -43,10 +43,10 @@ Partial Public Class FormDetalhesXML
             mDocumento = New XmlDocument
         End If
 
-        ' Read with the system's default ANSI code page. LoadXml takes a string, so the encoding
+        ' Read as UTF-8, the encoding of the SAT's XML. LoadXml takes a string, so the encoding
         ' in the XML declaration does not change how the bytes were decoded. A malformed file
         ' throws before the views are updated.
-        Dim conteudoArquivo = File.ReadAllText(Nome_Arquivo, Encoding.Default)
+        Dim conteudoArquivo = File.ReadAllText(Nome_Arquivo, Encoding.UTF8)
         mDocumento.LoadXml(conteudoArquivo)
 
         rtbXmlSource.Text = conteudoArquivo
@@ -63,8 +63,8 @@ Partial Public Class FormDetalhesXML
         End If
 
         ' A read or parse error here propagates to Buscar_Arqivos_Pasta, which skips that file
-        ' without adding it to lbArquivos.
-        Dim conteudoArquivo = File.ReadAllText(Nome_Arquivo, Encoding.Default)
+        ' without adding it to lbArquivos. Read as UTF-8, like a single file.
+        Dim conteudoArquivo = File.ReadAllText(Nome_Arquivo, Encoding.UTF8)
         mDocumento.LoadXml(conteudoArquivo)
 
         rtbXmlSource.Text = conteudoArquivo
@@ -474,27 +474,24 @@ Partial Public Class FormDetalhesXML
         Dim comando As String = ""
 
 
-        ' Bounds here are exclusive but inclusive in the sales query, and both run from
-        ' 00:00:01.000 to 23:59:59.000. A row stamped exactly at midnight, or later than
-        ' 23:59:59.000, falls outside the range, and this query also drops rows stamped exactly on
-        ' either bound. NOLOCK reads without shared locks, so rows from uncommitted transactions
-        ' can appear.
+        ' Bounds are inclusive, as in the sales query, and both run from 00:00:00.000 to
+        ' 23:59:59.997 (the last instant a datetime holds), so the whole of both days is searched.
+        ' NOLOCK reads without shared locks, so rows from uncommitted transactions can appear.
         comando = "select valorCupom, XmlRetorno,Situacao, DataConfirmacao, NumeroExtrato, ChaveConsulta 
-        from tblCancelamentoSatXml  (NOLOCK) where DataHoraAtualizacao > @inicio and
-        DataHoraAtualizacao < @fim
+        from tblCancelamentoSatXml  (NOLOCK) where DataHoraAtualizacao >= @inicio and
+        DataHoraAtualizacao <= @fim
         order by numeroextrato"
 
         Dim con As SqlConnection = New SqlConnection("server = " & My.Settings.Sat_Local_Servidor & ";database = " & My.Settings.Sat_Nome_Banco & ";
                 uid = " & My.Settings.Sat_Usuario_Banco & "; pwd = " & My.Settings.Sat_Senha_Banco & "")
         Dim cmd As SqlCommand = New SqlCommand(comando)
-        cmd.Parameters.AddWithValue("@inicio", inicio2 & " 00:00:01.000")
-        cmd.Parameters.AddWithValue("@fim", fim2 & " 23:59:59.000")
+        cmd.Parameters.AddWithValue("@inicio", inicio2 & " 00:00:00.000")
+        cmd.Parameters.AddWithValue("@fim", fim2 & " 23:59:59.997")
         cmd.Connection = con
         Dim ds As DataSet = New DataSet
         Dim da As SqlDataAdapter = New SqlDataAdapter
 
-        ' Any error in Open or Fill is discarded. The DataSet then has no table of that name,
-        ' Tables(...) returns Nothing and the loop below throws.
+        ' An error in Open or Fill is logged and ends the search, with the connection released.
         Try
             con.Open()
 
@@ -503,6 +500,10 @@ Partial Public Class FormDetalhesXML
             con.Close()
 
         Catch ex As Exception
+            Consultar_Status_Sat.Ultima_Fala_Sat("Erro função pesquisarXlmCanceladoBancoDados: " & ex.ToString & "", "FormDetalhesXML")
+            Return False
+        Finally
+            con.Dispose()
         End Try
 
 
@@ -590,8 +591,8 @@ Partial Public Class FormDetalhesXML
         Dim con As SqlConnection = New SqlConnection("server = " & My.Settings.Sat_Local_Servidor & ";database = " & My.Settings.Sat_Nome_Banco & ";
                 uid = " & My.Settings.Sat_Usuario_Banco & "; pwd = " & My.Settings.Sat_Senha_Banco & "")
         Dim cmd As SqlCommand = New SqlCommand(comando)
-        cmd.Parameters.AddWithValue("@inicio", inicio2 & " 00:00:01.000")
-        cmd.Parameters.AddWithValue("@fim", fim2 & " 23:59:59.000")
+        cmd.Parameters.AddWithValue("@inicio", inicio2 & " 00:00:00.000")
+        cmd.Parameters.AddWithValue("@fim", fim2 & " 23:59:59.997")
         cmd.Connection = con
         Dim ds As DataSet = New DataSet
         Dim da As SqlDataAdapter = New SqlDataAdapter
@@ -604,6 +605,10 @@ Partial Public Class FormDetalhesXML
             con.Close()
 
         Catch ex As Exception
+            Consultar_Status_Sat.Ultima_Fala_Sat("Erro função pesquisarXlmBancoDados: " & ex.ToString & "", "FormDetalhesXML")
+            Return False
+        Finally
+            con.Dispose()
         End Try
 
 
@@ -923,7 +928,7 @@ Partial Public Class FormDetalhesXML
         Dim comando As String = ""
 
 
-        ' Unlike the listing query, the bounds here are inclusive and there is no NOLOCK hint.
+        ' The bounds are inclusive, as in the listing query, but there is no NOLOCK hint.
         comando = "select valorCupom, XmlRetorno,Situacao, DataConfirmacao, NumeroExtrato, ChaveConsulta 
         from tblCancelamentoSatXml where DataHoraAtualizacao >= @inicio and
         DataHoraAtualizacao <= @fim
@@ -932,8 +937,8 @@ Partial Public Class FormDetalhesXML
         Dim con As SqlConnection = New SqlConnection("server = " & My.Settings.Sat_Local_Servidor & ";database = " & My.Settings.Sat_Nome_Banco & ";
                 uid = " & My.Settings.Sat_Usuario_Banco & "; pwd = " & My.Settings.Sat_Senha_Banco & "")
         Dim cmd As SqlCommand = New SqlCommand(comando)
-        cmd.Parameters.AddWithValue("@inicio", inicio2 & " 00:00:01.000")
-        cmd.Parameters.AddWithValue("@fim", fim2 & " 23:59:59.000")
+        cmd.Parameters.AddWithValue("@inicio", inicio2 & " 00:00:00.000")
+        cmd.Parameters.AddWithValue("@fim", fim2 & " 23:59:59.997")
         cmd.Connection = con
         Dim ds As DataSet = New DataSet
         Dim da As SqlDataAdapter = New SqlDataAdapter
@@ -946,6 +951,10 @@ Partial Public Class FormDetalhesXML
             con.Close()
 
         Catch ex As Exception
+            Consultar_Status_Sat.Ultima_Fala_Sat("Erro função PesquisarDataXlmCanceladoBancoDados: " & ex.ToString & "", "FormDetalhesXML")
+            Return False
+        Finally
+            con.Dispose()
         End Try
 
 
@@ -1199,8 +1208,8 @@ Partial Public Class FormDetalhesXML
         Dim con As SqlConnection = New SqlConnection("server = " & My.Settings.Sat_Local_Servidor & ";database = " & My.Settings.Sat_Nome_Banco & ";
                 uid = " & My.Settings.Sat_Usuario_Banco & "; pwd = " & My.Settings.Sat_Senha_Banco & "")
         Dim cmd As SqlCommand = New SqlCommand(comando)
-        cmd.Parameters.AddWithValue("@inicio", inicio2 & " 00:00:01.000")
-        cmd.Parameters.AddWithValue("@fim", fim2 & " 23:59:59.000")
+        cmd.Parameters.AddWithValue("@inicio", inicio2 & " 00:00:00.000")
+        cmd.Parameters.AddWithValue("@fim", fim2 & " 23:59:59.997")
         cmd.Connection = con
         Dim ds As DataSet = New DataSet
         Dim da As SqlDataAdapter = New SqlDataAdapter
@@ -1213,6 +1222,10 @@ Partial Public Class FormDetalhesXML
             con.Close()
 
         Catch ex As Exception
+            Consultar_Status_Sat.Ultima_Fala_Sat("Erro função pesquisarDataXlmBancoDados: " & ex.ToString & "", "FormDetalhesXML")
+            Return False
+        Finally
+            con.Dispose()
         End Try
 
 

@@ -129,7 +129,8 @@ Public Class FormMontagemSat
 
 
     ''' <summary>
-    ''' Adds each obsFisco/xTexto note, then one line per ICMSTot that carries the vICMS figure.
+    ''' Adds each obsFisco/xTexto note, then the line with the approximate total of taxes
+    ''' (vCFeLei12741) when the CF-e carries it.
     ''' </summary>
     Public Function tributario()
 
@@ -164,10 +165,10 @@ Public Class FormMontagemSat
 
         Next
 
-        Dim stamp7 As XmlNodeList = xmlrequest.SelectNodes("CFe/infCFe/total/ICMSTot")
+        Dim stamp7 As XmlNodeList = xmlrequest.SelectNodes("CFe/infCFe/total/vCFeLei12741")
 
         For Each itemxml As XmlElement In stamp7
-            Dim destCPF7 As String = itemxml.SelectSingleNode("vICMS").InnerText()
+            Dim destCPF7 As String = itemxml.InnerText()
 
             ' The amount is appended as it appears in the XML, without any reformatting.
             Dim ParteDois As String = "Valor aproximado dos tributos do CF-e-SAT - Lei 12.741/12    R$ " + destCPF7
@@ -223,6 +224,7 @@ Public Class FormMontagemSat
         Try
             xmlrequest.Load(Local_XML_Sat.localxmlSatVendaRetorno)
         Catch ex As Exception
+            arq.Close()
             MsgBox("Erro ao ler arquivo XML.")
             Return (False)
         End Try
@@ -527,6 +529,11 @@ Public Class FormMontagemSat
             ' If there are several ide or total nodes, the last one found supplies the extract
             ' number and the total.
             extrato = itemxml.SelectSingleNode("nCFe").InnerText()
+        Next
+
+        ' The consumer's CPF or CNPJ, when the cancelled sale identified one.
+        For Each itemxml As XmlElement In xmlrequest.SelectNodes("CFeCanc/infCFe/dest/CPF | CFeCanc/infCFe/dest/CNPJ")
+            CpfCnpj = itemxml.InnerText()
         Next
 
         totalCupom = ""

@@ -84,6 +84,8 @@ Public Class FormXMLSatPendente
             con.Close()
         Catch ex As Exception
             Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao CarregarListaSatPendente.", "FormXMLSatPendente")
+            con.Dispose()
+            Exit Sub
         End Try
         Dim cont As Integer = 0
         For count As Integer = 0 To ds.Tables("tblSatMansagemRetorno").Rows.Count - 1
@@ -138,11 +140,12 @@ Public Class FormXMLSatPendente
             con.Close()
         Catch ex As Exception
             Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Automatica_Atualizar_XML.", "FormXMLSatPendente")
+            con.Dispose()
         End Try
         Dim cont As Integer = 0
         Try
-            ' This Try also catches the missing table when the fill above failed. Any error here
-            ' stops the remaining rows.
+            ' This Try also catches the missing table when the fill above failed. A row whose
+            ' answer can't be read is logged in its own Try, and the next rows go on.
             For count As Integer = 0 To ds.Tables("tblSatMansagemRetorno").Rows.Count - 1
                 Dim codigovenda As String = ds.Tables("tblSatMansagemRetorno").Rows(count)("codigovenda")
                 Dim RetornoSat As String = ds.Tables("tblSatMansagemRetorno").Rows(count)("RetornoSat")
@@ -150,7 +153,11 @@ Public Class FormXMLSatPendente
                 Dim nomepc As String = ds.Tables("tblSatMansagemRetorno").Rows(count)("nomepc")
                 Dim DataHoraAtualizacao As String = ds.Tables("tblSatMansagemRetorno").Rows(count)("DataHoraAtualizacao")
 
-                Call Ler_Lote_XML(codigovenda, RetornoSat, "", "")
+                Try
+                    Call Ler_Lote_XML(codigovenda, RetornoSat, "", "")
+                Catch ex As Exception
+                    Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Ler_Lote_XML " & codigovenda & ".", "FormXMLSatPendente")
+                End Try
 
                 cont = cont + 1
             Next count
@@ -179,7 +186,11 @@ Public Class FormXMLSatPendente
                 Dim x3 As String = ITENS(3)
                 Dim x4 As String = ITENS(4)
 
-                Call Ler_Lote_XML(x0, x1, "", "")
+                Try
+                    Call Ler_Lote_XML(x0, x1, "", "")
+                Catch ex As Exception
+                    Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Ler_Lote_XML " & x0 & ".", "FormXMLSatPendente")
+                End Try
                 cont1 = cont1 + 1
             Next
         End If
@@ -197,7 +208,7 @@ Public Class FormXMLSatPendente
 
         ' The seventh pipe-separated field of the device answer holds the receipt XML in Base64,
         ' read here as UTF-8. If there are fewer than seven fields or the Base64 is bad, this
-        ' throws before anything is saved, and nothing in this method catches it.
+        ' throws before anything is saved, to the caller, which logs it.
         Dim XMLBUFFER() As Byte = Convert.FromBase64String(RetornoSat.ToString.Split("|"c)(6).ToString)
 
         ' The value stored in XmlRetorno is this re-serialized element, not the decoded text as
@@ -217,12 +228,12 @@ Public Class FormXMLSatPendente
         Dim ChaveConsulta As String = RetornoSat.ToString.Split("|"c)(8).ToString
         Dim ValorCupom As String = RetornoSat.ToString.Split("|"c)(9).ToString
 
-        ' CDbl reads with the current culture, so the dot from the XML becomes a comma first:
-        ' "15.90" becomes "15,90" and then 15.9.
+        ' The dot from the XML becomes a comma, read with pt-BR's decimal comma whatever the
+        ' machine's culture: "15.90" becomes "15,90" and then 15.9.
         ValorCupomElementa = Replace(ValorCupomElementa, ".", ",", 1, -1, CompareMethod.Binary)
 
         ' ValorCupomConvert stays "0", so the stored total is the vCFe value alone.
-        Dim ValorCupomCalculado As Double = CDbl(ValorCupomElementa) + CDbl(ValorCupomConvert)
+        Dim ValorCupomCalculado As Double = Double.Parse(ValorCupomElementa, New Globalization.CultureInfo("pt-BR")) + CDbl(ValorCupomConvert)
 
         Dim Situacao As String = "Confirmada"
         Dim chaveNova As String = ChaveConsulta
@@ -319,6 +330,7 @@ Public Class FormXMLSatPendente
                 con.Close()
             Catch ex As Exception
                 Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Automaticamente_Atualizar_Cancelamento.", "FormXMLSatPendente")
+                con.Dispose()
             End Try
             Dim cont As Integer = 0
             For count As Integer = 0 To ds.Tables("tblCancelamentoSatXml").Rows.Count - 1
@@ -393,7 +405,11 @@ UPDATE tblProdVendido set Situacao=@Cancelado where CodigoVenda=@codigoVenda
     Private Sub lstXMLPendentes_DoubleClick(sender As Object, e As EventArgs) Handles lstXMLPendentes.DoubleClick
         Dim codigovenda As String = lstXMLPendentes.SelectedItems(0).SubItems(0).Text
         Dim RetornoSat As String = lstXMLPendentes.SelectedItems(0).SubItems(1).Text
-        Call Ler_Lote_XML(codigovenda, RetornoSat, "", "")
+        Try
+            Call Ler_Lote_XML(codigovenda, RetornoSat, "", "")
+        Catch ex As Exception
+            Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Ler_Lote_XML " & codigovenda & ".", "FormXMLSatPendente")
+        End Try
     End Sub
 End Class
 End Namespace

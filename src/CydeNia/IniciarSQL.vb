@@ -49,19 +49,20 @@ Module IniciarSQL
     ''' without waiting for either change; always returns True.
     ''' </summary>
     Private Function abrirSQL()
-        Dim sc As New ServiceController("MSSQLSERVER")
+        Using sc As New ServiceController("MSSQLSERVER")
 
-        If sc.Status = ServiceControllerStatus.Stopped Or sc.Status = ServiceControllerStatus.StopPending Then
-            sc.Start()
-            MsgBox("Stop")
+            If sc.Status = ServiceControllerStatus.Stopped Or sc.Status = ServiceControllerStatus.StopPending Then
+                sc.Start()
+                MsgBox("Stop")
 
-        Else
+            Else
 
-            sc.Stop()
+                sc.Stop()
 
-            MsgBox("Start")
+                MsgBox("Start")
 
-        End If
+            End If
+        End Using
 
         Return True
 

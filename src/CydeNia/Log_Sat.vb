@@ -64,6 +64,7 @@ Public Class Log_Sat
                 sqlConexao.Close()
             Catch ex As Exception
                 Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao CarregarLogsSat 1º parte.", "Log_Sat")
+                sqlConexao.Dispose()
             End Try
 
             ' li is the index of the item just added, so its sub-item lands in the Retorno Sat

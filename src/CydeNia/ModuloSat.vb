@@ -49,12 +49,12 @@ Module ModuloSat
         ' HH:mm:ss".
         Dim DataHora As String = Data & " " & Hora
         Dim identificador_gerado = gerar_Id_Unica("tblSatMansagemRetorno")
-        ' IdCod is the current row count plus one, counted in the same batch as the insert. With
-        ' 41 rows, the new row gets 42.
+        ' IdCod is the highest IdCod plus one, read in the same batch as the insert. With a highest
+        ' IdCod of 41, the new row gets 42, also after rows were deleted.
         strCmdSalvar_Sat = "
 declare @codigoMensagem as int;
 
-set @codigoMensagem = (SELECT COUNT(*) FROM tblSatMansagemRetorno (NOLOCK) )
+set @codigoMensagem = (SELECT isnull(MAX(IdCod),0) FROM tblSatMansagemRetorno (NOLOCK) )
 
 set @codigoMensagem = @codigoMensagem + 1
 
@@ -379,7 +379,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                         Dim Hora As String = DataHora.ToString("HH:mm:ss")
                         Dim Data_CancelarVendaSat = Data
                         Dim Hora_CancelarVendaSat = Hora
-                        SalvarRetornoSat(codigoVenda, statusSessaoCancel, FabricanteSat, "ConferirStatusSat", Data_CancelarVendaSat, Hora_CancelarVendaSat)
+                        SalvarRetornoSat(codigoVenda, statusSessaoCancel, FabricanteSat, "CancelarVendaSat", Data_CancelarVendaSat, Hora_CancelarVendaSat)
                         Form1.ReiniciarApp()
                     Catch ex As Exception
                         Form1.ReiniciarApp()
@@ -724,8 +724,8 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
     End Function
     ''' <summary>
     ''' Reads localxmlSatCancelRetorno and collects every attribute value and text node in document
-    ''' order. Setting XmlResolver to Nothing stops the reader from fetching external DTDs or
-    ''' entities. Always returns True.
+    ''' order, then closes the file. Setting XmlResolver to Nothing stops the reader from fetching
+    ''' external DTDs or entities. Always returns True.
     ''' </summary>
     Public Function puxarXmlCancel()
         Dim vendaSat As New XmlTextReader(localxmlSatCancelRetorno)
@@ -752,6 +752,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
         For Each Str As String In valores
 
         Next
+        vendaSat.Close()
 
         Return True
 
@@ -785,6 +786,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
         For Each Str As String In valores
 
         Next
+        vendaSat.Close()
 
         Return True
 
@@ -792,14 +794,13 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
 
     ''' <summary>
     ''' Returns True when this sale has no logged 06000 reply, meaning it has no rows or only rows
-    ''' with other codes. Returns False once any 06000 reply exists, on error, or when no row comes
-    ''' back.
+    ''' with other codes. Returns False once any 06000 reply exists, or on error.
     ''' </summary>
     Public Function BuscarSatMensagem(codigo_Venda)
         ' Counts this sale's logged replies. If there are any, it recounts only those carrying
         ' code 06000 within the first 16 characters; "19998|06000|" is 12 characters, so a
-        ' five-digit session keeps the code inside that window. The last select reads from the
-        ' table itself, so an entirely empty table returns no row.
+        ' five-digit session keeps the code inside that window. The last select returns one row
+        ' even while the table is still empty.
         Dim strCmd As String = "
 declare @qtd as int;
 
@@ -810,7 +811,7 @@ if (@qtd > 0)
 set @qtd = (select COUNT(*) as qtdEncontrada from tblSatMansagemRetorno (NOLOCK)
          where CodigoVenda = CONVERT ( BIGINT , @codigoVenda) and LEFT(RetornoSat,16) like '%|06000|%')
 
-select top 1 @qtd as qtdEncontrada from tblSatMansagemRetorno"
+select @qtd as qtdEncontrada"
         Dim autoCompCollection As New AutoCompleteStringCollection()
         con_Sat = New SqlConnection(strCon_Sat)
         Cmd_Sat = New SqlCommand(strCmd, con_Sat)
@@ -837,6 +838,8 @@ select top 1 @qtd as qtdEncontrada from tblSatMansagemRetorno"
         Catch ex As Exception
             Ultima_Fala_Sat("Falha ao buscarSatMensagem", "ModuloSat")
             Return False
+        Finally
+            con_Sat.Dispose()
         End Try
 
     End Function

@@ -71,6 +71,7 @@ and not exists (select*from tblRetornoSatXml (NOLOCK) a where a.codigovenda = b.
 
             Catch ex As Exception
                 ' A failed query ends the run with False before any row is processed.
+                con.Dispose()
                 Return False
 
             End Try
@@ -83,7 +84,8 @@ and not exists (select*from tblRetornoSatXml (NOLOCK) a where a.codigovenda = b.
                 Dim Dados_Msg_Sat As String = ds.Tables("tblSatMansagemRetorno").Rows.Item(infos).Item("RetornoSat")
                 Dim Nome_Pc As String = ds.Tables("tblSatMansagemRetorno").Rows.Item(infos).Item("NomePc")
                 Dim DataHoraAtualizacao As String = ds.Tables("tblSatMansagemRetorno").Rows.Item(infos).Item("DataHoraAtualizacao")
-                Dim Cpf_Cnpj As String = ds.Tables("tblSatMansagemRetorno").Rows.Item(infos).Item("Cpf_Cnpj")
+                ' NULL when the sale has no row (or no Cpf_Cnpj) in tblGeradoXmlVenda: read as "".
+                Dim Cpf_Cnpj As String = ds.Tables("tblSatMansagemRetorno").Rows.Item(infos).Item("Cpf_Cnpj").ToString()
                 Dim infos_retorno As String = Dados_Msg_Sat
 
                 ' RetornoSat is pipe-separated. Field 6 holds the base64 receipt XML, field 8 the
@@ -158,7 +160,7 @@ and not exists (select*from tblRetornoSatXml (NOLOCK) a where a.codigovenda = b.
 
 
         Catch ex As Exception
-
+            Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao VerificarSatEmitidoENaoSalvoBanco: " & ex.Message & "", "VerificarSatEmitidoENaoSalvo")
         End Try
 
         Return False

@@ -52,6 +52,8 @@ Module Conferir_Data_Hora
             Catch generatedExceptionName As Exception
 
                 socket.Close()
+                ' No reply: the outer Catch keeps the computer's time.
+                Throw
             End Try
 
             ' Bytes 40–47 hold the transmit timestamp: seconds since 1900 and fractions of 2^-32,
@@ -85,9 +87,10 @@ Module Conferir_Data_Hora
 
         Try
 
-            Dim DataHoraAtual As String = Now.ToString("dd/MM/yyyy HH:mm:ss")
+            Dim DataHoraAtual As Date = Now
 
-            If My.Settings.Sat_DataHoraEmUso = "" Or My.Settings.Sat_DataHoraEmUso > DataHoraAtual Then
+            ' The stamp is written by Form1 as "dd/MM/yyyy HH:mm:ss" and read back as a date.
+            If My.Settings.Sat_DataHoraEmUso = "" OrElse Date.ParseExact(My.Settings.Sat_DataHoraEmUso, "dd/MM/yyyy HH:mm:ss", Nothing) > DataHoraAtual Then
 
                 ' Without internet, the user must confirm the clock; Yes returns True, and No
                 ' disposes Form1. With internet, the clock is set and the function returns False.

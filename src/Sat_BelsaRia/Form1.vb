@@ -88,7 +88,6 @@ Public Class Form1
     Private Function Falha_iniciar_sql()
         Try
             Me.WindowState = System.Windows.Forms.FormWindowState.Normal
-            Return False
         Catch ex As Exception
         End Try
 
@@ -1000,8 +999,8 @@ Public Class Form1
 
 
             ' Writes the current time each tick as a "dd/MM/yyyy HH:mm:ss" text stamp. An empty
-            ' value is written as well.
-            If My.Settings.Sat_DataHoraEmUso < Now.ToString("dd/MM/yyyy HH:mm:ss") Or My.Settings.Sat_DataHoraEmUso = "" Then
+            ' value is written as well. The stored stamp is read back as a date, not compared as text.
+            If My.Settings.Sat_DataHoraEmUso = "" OrElse Date.ParseExact(My.Settings.Sat_DataHoraEmUso, "dd/MM/yyyy HH:mm:ss", Nothing) < Now Then
                 Try
                     'verificar se tem mais de um sistema rodando
                     My.Settings.Sat_DataHoraEmUso = Now.ToString("dd/MM/yyyy HH:mm:ss")

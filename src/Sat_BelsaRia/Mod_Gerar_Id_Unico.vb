@@ -41,6 +41,8 @@ Module Mod_Gerar_Id_Unico
 
         Catch ex As Exception
             Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao gerar_Id_Unica.", "Mod_Gerar_Id_Unico")
+            con.Dispose()
+            Return False
         End Try
 
         If dr.Read() Then
@@ -53,7 +55,8 @@ Module Mod_Gerar_Id_Unico
 
         con.Dispose()
 
-        ' This always returns True, and the code itself is read from Codigo_Id_Unico.
+        ' True once the count was read (False when the query failed, leaving Codigo_Id_Unico as
+        ' it was); the code itself is read from Codigo_Id_Unico.
         Return True
     End Function
 

@@ -29,9 +29,9 @@ Module Salvando_xmlRetornoSat
 
 
         Dim valorApagarSat As Double
-        ' acressimo is always "0", so the stored value equals ValorSat. CDbl reads ValorSat in the
-        ' current culture.
-        valorApagarSat = CDbl(ValorSat) + CDbl(acressimo)
+        ' acressimo is always "0", so the stored value equals ValorSat. ValorSat comes with a decimal
+        ' comma ("12,50"), read with pt-BR's decimal comma whatever the machine's culture.
+        valorApagarSat = Double.Parse(ValorSat, New Globalization.CultureInfo("pt-BR")) + CDbl(acressimo)
 
         Dim Situacao, NumeroExtratoGerado As String
         Situacao = "Confirmada"
@@ -198,7 +198,7 @@ select*from tblGeradoXmlVenda  (NOLOCK)  where CodigoVenda = @codigoVenda"
         acressimo = "0"
 
         Dim valorApagarSat As Double
-        valorApagarSat = CDbl(ValorSat) + CDbl(acressimo)
+        valorApagarSat = Double.Parse(ValorSat, New Globalization.CultureInfo("pt-BR")) + CDbl(acressimo)
 
         Dim Situacao, NumeroExtratoGerado As String
         Situacao = "Cancelada"

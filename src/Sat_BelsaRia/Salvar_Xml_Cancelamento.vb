@@ -52,8 +52,8 @@ Module Salvar_Xml_Cancelamento
 
         Dim objectsRetVendaCanc As XPath.XPathNavigator = navegador.SelectSingleNode("/CFeCanc/infCFe")
         Data_Emi = navegador.SelectSingleNode("//dEmi").ToString
-        ' hEmi is converted to Integer, so a leading zero is lost: "093005" becomes 93005 and
-        ' later formats as "9:30:05".
+        ' hEmi is converted to Integer, so a leading zero is lost: "093005" becomes 93005; the
+        ' "00:00:00" format below puts it back.
         Hora_Emi = navegador.SelectSingleNode("//hEmi").ToString
         chaveAcesso = navegador.SelectSingleNode("//nCFe").ToString
         valorBruto = navegador.SelectSingleNode("//vCFe").ToString
@@ -82,10 +82,10 @@ Module Salvar_Xml_Cancelamento
             Next
         Next
 
-        ' CDbl uses the current culture, so swapping the dot for a comma relies on a comma decimal
-        ' separator. ValorVlTroco is always 0, so SubTotal equals vCFe.
+        ' The comma form is read with pt-BR's decimal comma, whatever the machine's culture.
+        ' ValorVlTroco is always 0, so SubTotal equals vCFe.
         valorBruto = Replace(valorBruto, ".", ",")
-        SubTotal = CDbl(valorBruto) + CDbl(ValorVlTroco)
+        SubTotal = Double.Parse(valorBruto, New Globalization.CultureInfo("pt-BR")) + CDbl(ValorVlTroco)
         Dim StatusRetorno As String = "Confirmada"
         Dim chaveAux As String = chave
         Dim verificaXml As Boolean = Consultar_Xml_Cancel(chaveAux)

@@ -52,8 +52,8 @@ Module Salvar_Xml_Venda
 
         Dim objectsRetVenda As XPath.XPathNavigator = navegador.SelectSingleNode("/CFe/infCFe")
         Data_Emi = navegador.SelectSingleNode("//dEmi").ToString
-        ' Stored as Integer, which drops a leading zero: "083000" becomes 83000 and prints as
-        ' "8:30:00".
+        ' Stored as Integer, which drops a leading zero: "083000" becomes 83000; the "00:00:00"
+        ' format below puts it back.
         Hora_Emi = navegador.SelectSingleNode("//hEmi").ToString
         chaveAcesso = navegador.SelectSingleNode("//nCFe").ToString
         valorBruto = navegador.SelectSingleNode("//vCFe").ToString
@@ -81,10 +81,10 @@ Module Salvar_Xml_Venda
             Next
         Next
 
-        ' CDbl depends on a comma decimal separator here. With ValorVlTroco fixed at 0, SubTotal
-        ' is just vCFe.
+        ' The comma form is read with pt-BR's decimal comma, whatever the machine's culture. With
+        ' ValorVlTroco fixed at 0, SubTotal is just vCFe.
         valorBruto = Replace(valorBruto, ".", ",")
-        SubTotal = CDbl(valorBruto) + CDbl(ValorVlTroco)
+        SubTotal = Double.Parse(valorBruto, New Globalization.CultureInfo("pt-BR")) + CDbl(ValorVlTroco)
         Dim StatusRetorno As String = "Confirmada"
         Dim chaveAux As String = chave
         Dim verificaXml As Boolean = Consultar_Xml_Cupom(chaveAux)
