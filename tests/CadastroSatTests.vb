@@ -24,7 +24,8 @@ Public Class CadastroSatTests
         Telas.Form1 = Nothing
         Telas.Form1.ControleSat.Enabled = False
         Executar("delete from tblSat")
-        Executar("insert into tblSat (Codigo, NomeSat, NumeroSerie, Fabricante, SignAC, NomeComputador) values ('1', 'SAT A', '111', 'Kryptus', 'SIGN1', 'OUTROPC'), ('2', 'SAT B', '222', 'Elgin', 'SIGN2', '')")
+        ' Aparelhos gravados pelo SQL da loja, com SignAC e computador nulos.
+        Executar("insert into tblSat (Codigo, NomeSat, NumeroSerie, Fabricante, SignAC, NomeComputador) values ('1', 'SAT A', '111', 'Kryptus', NULL, 'OUTROPC'), ('2', 'SAT B', '222', 'Elgin', 'SIGN2', NULL)")
         Dim tela = Telas.FormCadastroSat
         tela.Show()
         Try

@@ -215,7 +215,10 @@ Public Class FormCadastroSat
 
         Dim strCmd_Sat = ""
 
-        strCmd_Sat = "select codigo, nomesat, NumeroSerie, Fabricante,SignAC, NomeComputador" & vbCrLf &
+        ' isnull turns a column left NULL (a device entered by the shop's own SQL, without SignAC,
+        ' say) into '', since each one is added to the list as text.
+        strCmd_Sat = "select isnull(codigo,'') as codigo, isnull(nomesat,'') as nomesat, isnull(NumeroSerie,'') as NumeroSerie," & vbCrLf &
+        "        isnull(Fabricante,'') as Fabricante, isnull(SignAC,'') as SignAC, isnull(NomeComputador,'') as NomeComputador" & vbCrLf &
         "        from tblSat (NOLOCK) " & vbCrLf &
         "        order by CONVERT(INT, LEFT(Codigo, CHARINDEX('-', Codigo + '-') - 1))"
 
@@ -242,8 +245,8 @@ Public Class FormCadastroSat
         Dim cont As Integer = 0
 
         For x = 0 To dadoSat.Tables("tblSat").Rows.Count - 1
-            ' NomeComputador is assigned to a String. salvarSat always writes a string here, empty
-            ' when the device is not used on this computer.
+            ' NomeComputador is assigned to a String: empty when the device is not used on this
+            ' computer.
             Dim nomeComputadorTabela As String = dadoSat.Tables("tblSat").Rows(x).Item("NomeComputador")
             ' The item text stays "" because the first column is 1 pixel wide. Sub-items 1 to 6
             ' hold codigo, nomesat, NumeroSerie, Fabricante, SignAC and NomeComputador, and
