@@ -263,6 +263,13 @@ Public Class SatTests
         Return codigo
     End Function
 
+    ''' <summary>Uma resposta 06000 do SAT que não se lê (campos a menos), de uma venda nova.</summary>
+    Private Function RespostaIlegivel() As String
+        Dim codigo = NovoCodigo()
+        Executar("insert into tblSatMansagemRetorno (CodigoVenda, RetornoSat, NomeSat, NomePc, DataHoraAtualizacao) values (@p0, '123|06000|0000|Emitido com sucesso', 'Sefaz', 'PC', GETDATE())", codigo)
+        Return codigo
+    End Function
+
     Private Sub AssertGuardada(codigo As String, item As String)
         Dim resposta = Valor("select RetornoSat from tblSatMansagemRetorno where CodigoVenda = @p0", codigo)
         Dim linha = Consultar("select Situacao, ChaveConsulta, XmlRetorno from tblRetornoSatXml where CodigoVenda = @p0", codigo)
@@ -278,8 +285,7 @@ Public Class SatTests
         Dim tela = Preparar()
         Dim clicada = VendaPendente(tela, "Pão de queijo")
         ' Uma resposta 06000 que não se lê (campos a menos) fica antes da que Atualizar guarda.
-        Dim ilegivel = NovoCodigo()
-        Executar("insert into tblSatMansagemRetorno (CodigoVenda, RetornoSat, NomeSat, NomePc, DataHoraAtualizacao) values (@p0, '123|06000|0000|Emitido com sucesso', 'Sefaz', 'PC', GETDATE())", ilegivel)
+        Dim ilegivel = RespostaIlegivel()
         Dim atualizada = VendaPendente(tela, "Café")
         Dim pendentes = Telas.FormXMLSatPendente
         pendentes.Show()
@@ -321,8 +327,7 @@ Public Class SatTests
     Sub Ciclo_e_exportacao_recuperam_sozinhos_as_emitidas_sem_XML()
         Dim tela = Preparar()
         ' Uma resposta 06000 que não se lê vem antes: o ciclo a registra e segue.
-        Dim ilegivel = NovoCodigo()
-        Executar("insert into tblSatMansagemRetorno (CodigoVenda, RetornoSat, NomeSat, NomePc, DataHoraAtualizacao) values (@p0, '123|06000|0000|Emitido com sucesso', 'Sefaz', 'PC', GETDATE())", ilegivel)
+        Dim ilegivel = RespostaIlegivel()
         Dim peloCiclo = VendaPendente(tela, "Pão de queijo")
         Try
             Passada(tela)
