@@ -56,6 +56,8 @@ Public Class BancoDadosTests
         Executar("delete from tblConfiguracaoSat")
         Executar("insert into tblConfiguracaoSat (Descricao, Definicao, Obs) values ('Sat_Dias_Pesquisas', '9', 'antes')")
         Config.Sat_HabilitarTeste = ""
+        Config.salvarXmlDiariamente = "Sim"
+        Config.EnviarEmailXmlMensal = "Sim"
         Dim arquivo = Path.Combine(Environment.GetEnvironmentVariable("WINPATHS_ROOT"), "C", "Hermes_", "Banco", "AcessoBancoDadosSat.txt")
         If File.Exists(arquivo) Then File.Delete(arquivo)
         Dim tela = Telas.formBancoDados
@@ -64,6 +66,10 @@ Public Class BancoDadosTests
             tela.cbxDiasBuscas.Text = "3"
             tela.cbxMinutosPesquisa.Text = "10"
             tela.cbxSegundosIniciar.Text = "20"
+            ' Não escolhido nas opções de XML é guardado, como o Sim.
+            tela.cbxSalvarXmlDiaria.SelectedItem = "Não"
+            tela.cbxEnviarEmailXml.SelectedItem = "Não"
+            Assert.Equal({"Não", "Não"}, {Config.salvarXmlDiariamente, Config.EnviarEmailXmlMensal})
             Assert.Empty(FecharCaixas(Sub() tela.btnGravar.PerformClick()))
             Assert.Equal("Novo banco Gravado com sucesso! Click Reiniciar.", tela.lblInforme.Text)
             Assert.Equal({"3", "10", "20"}, {Config.Sat_Dias_Pesquisas, Config.Sat_MinutosPesquisa, Config.SegundosIniciar})
@@ -80,6 +86,7 @@ Public Class BancoDadosTests
             Assert.Equal(10, tabela.Rows.Cast(Of DataRow)().Select(Function(r) r("Descricao")).Distinct().Count())
             Assert.Equal({"Sat_Dias_Pesquisas", "3", "antes"}, tabela.Rows(0).ItemArray.Select(Function(v) v.ToString()).ToArray())
             Assert.Equal("20", Valor("select Definicao from tblConfiguracaoSat where Descricao = 'SegundosIniciar'"))
+            Assert.Equal("Não", Valor("select Definicao from tblConfiguracaoSat where Descricao = 'salvarXmlDiariamente'"))
 
             ' Lidos de volta: o arquivo e a tabela devolvem os valores às configurações, vazios inclusive.
             Config.Sat_Dias_Pesquisas = "7"
@@ -214,6 +221,16 @@ Public Class BancoDadosTests
                          Consultar("select NumCadCaixa, Monitorado, NomeSat from tblCadastroCaixa order by NumCadCaixa").Rows.Cast(Of DataRow)().
                              Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
             Assert.Equal({False, True, True}, tela.lstPDVs.Items.Cast(Of ListViewItem).Select(Function(i) i.Checked).ToArray())
+
+            ' Todos desmarcados: nenhum PDV fica monitorado, no banco e nas configurações.
+            For Each item As ListViewItem In tela.lstPDVs.Items
+                item.Checked = False
+            Next
+            Assert.Equal({""}, FecharCaixas(Sub() tela.btnSalvar.PerformClick()).ToArray())
+            Assert.Equal({"1||", "2||", "3||"},
+                         Consultar("select NumCadCaixa, Monitorado, NomeSat from tblCadastroCaixa order by NumCadCaixa").Rows.Cast(Of DataRow)().
+                             Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
+            Assert.Equal("", Config.Sat_PDVs_Monitorados)
         Finally
             Telas.Form1 = Nothing
             Restaurar(antes)
@@ -272,24 +289,30 @@ Public Class BancoDadosTests
     <Fact>
     Sub Vendas_de_caixa_aberto_vao_ao_Sat_na_primeira_volta_tambem_com_contador_nulo()
         NovaForm1()
-        Executar("delete from tblGeradoXmlVenda where CodigoVenda in ('9301', '9302', '9303')")
-        Executar("delete from tblSatMansagemRetorno where CodigoVenda in (9301, 9302, 9303)")
+        Executar("delete from tblGeradoXmlVenda where CodigoVenda in ('9301', '9302', '9303', '9304')")
+        Executar("delete from tblSatMansagemRetorno where CodigoVenda in (9301, 9302, 9303, 9304)")
         Executar("insert into tblSatMansagemRetorno (CodigoVenda, RetornoSat, DataHoraAtualizacao) values (0, '1|08000|SAT em operação||', GETDATE())")
-        Executar("delete from tblCupomVenda where CodigoVenda in ('9301', '9302', '9303')")
+        Executar("delete from tblCupomVenda where CodigoVenda in ('9301', '9302', '9303', '9304')")
         Executar("delete from tblAberturaCaixa where NumeroCaixa in ('930', '931')")
         Executar("delete from tblCadastroCaixa where NumeroPcTerminal in ('CAIXA93A', 'CAIXA93F')")
         Executar("insert into tblCadastroCaixa (NumCadCaixa, NumeroPcTerminal) values ('93', 'CAIXA93A'), ('94', 'CAIXA93F')")
         Executar("insert into tblAberturaCaixa (NumeroCaixa, NumeroPcTerminal, Situacao) values ('930', 'CAIXA93A', 'Aberto'), ('931', 'CAIXA93F', 'fechado')")
-        Executar("insert into tblCupomVenda (CodigoVenda, NumeroAberturaCaixa) values ('9301', '930'), ('9302', '931'), ('9303', '930')")
-        Executar("insert into tblGeradoXmlVenda (CodigoVenda, xmlGerado, Cpf_Cnpj, Sat, Situacao, ContadorEnvio) values ('9301', '<CFe/>', '', 'Sim', 'Aguardando', NULL), ('9302', '<CFe/>', '', 'Sim', 'Aguardando', NULL), ('9303', '<CFe/>', '', 'Sim', 'Aguardando', 3)")
+        Executar("insert into tblCupomVenda (CodigoVenda, NumeroAberturaCaixa) values ('9301', '930'), ('9302', '931'), ('9303', '930'), ('9304', '930')")
+        ' 9301 e 9302 sem documento do consumidor (Cpf_Cnpj nulo), como o PDV grava a venda sem CPF.
+        Executar("insert into tblGeradoXmlVenda (CodigoVenda, xmlGerado, Cpf_Cnpj, Sat, Situacao, ContadorEnvio) values ('9301', '<CFe/>', NULL, 'Sim', 'Aguardando', NULL), ('9302', '<CFe/>', NULL, 'Sim', 'Aguardando', NULL), ('9303', '<CFe/>', '', 'Sim', 'Aguardando', 3), ('9304', '<CFe/>', '', 'Sim', 'Aguardando', NULL)")
+        Dim enviadas = Function() Consultar("select distinct CodigoVenda from tblSatMansagemRetorno where CodigoVenda in (9301, 9302, 9303, 9304) order by CodigoVenda").
+                                      Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString()).ToArray()
         Try
             FecharCaixas(Sub() BuscarVendaSat.Buscar_Vendas_Aberto("Kryptus"))
 
-            ' Só a venda do caixa aberto, ainda sem envios, chega ao aparelho (a resposta fica no log).
-            Assert.Equal({"9301"}, Consultar("select distinct CodigoVenda from tblSatMansagemRetorno where CodigoVenda in (9301, 9302, 9303)").
-                                       Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString()).ToArray())
+            ' Só as vendas do caixa aberto, ainda sem envios, chegam ao aparelho (a resposta fica no log).
+            Assert.Equal({"9301", "9304"}, enviadas())
             Assert.Equal("", Valor("select ContadorEnvio from tblGeradoXmlVenda where CodigoVenda = '9302'"))
             Assert.Equal("3", Valor("select ContadorEnvio from tblGeradoXmlVenda where CodigoVenda = '9303'"))
+
+            ' A do caixa fechado vai na busca dos caixas fechados.
+            FecharCaixas(Sub() BuscarVendaSat.Buscar_Vendas_Fechado("Kryptus"))
+            Assert.Equal({"9301", "9302", "9304"}, enviadas())
         Finally
             Telas.Form1 = Nothing
         End Try

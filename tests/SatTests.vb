@@ -172,6 +172,13 @@ Public Class SatTests
         For i = 1 To 120
             Assert.True(BuscarSatMensagem(nova), "consulta " & i)
         Next
+
+        ' Cada CF-e guardado devolve também a sua conexão, não só a da situação da venda, e mais de
+        ' cem CF-e seguem sendo guardados.
+        For i = 1 To 120
+            salvarXmlRetorno(nova, "CFe" & i, "", "", "<CFe/>", "1,00", i, "", Now.ToString("yyyy-MM-dd"), "10:00:00")
+            Assert.Equal(CStr(i), Valor("select count(*) from tblRetornoSatXml where CodigoVenda = @p0", nova))
+        Next
     End Sub
 
     ' ---------------------------------------------------------------- trabalho 7

@@ -53,6 +53,7 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
                 conMov_Sat.Close()
             Catch ex As Exception
                 Ultima_Fala_Sat("Falha ao Buscar_Vendas.", "BuscarVendaSat")
+                conMov_Sat.Dispose()
             End Try
 
             Dim n As Integer = 0
@@ -63,12 +64,13 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
 
                 For i As Integer = 0 To ds_Sat.Tables("tblgeradoxmlvenda").Rows.Count - 1
 
-                    ' A NULL in any of these columns makes the conversion to String throw. That
+                    ' A NULL CodigoVenda or xmlGerado makes the conversion to String throw. That
                     ' ends the loop, and the remaining rows are not sent although their counters
-                    ' were already raised.
+                    ' were already raised. A sale with no customer document (NULL Cpf_Cnpj) is
+                    ' sent with "".
                     Dim CodigoVenda As String = ds_Sat.Tables("tblgeradoxmlvenda").Rows(i)("CodigoVenda")
                     Dim xmlGerado As String = ds_Sat.Tables("tblgeradoxmlvenda").Rows(i)("xmlGerado")
-                    Dim Cpf_Cnpj As String = ds_Sat.Tables("tblgeradoxmlvenda").Rows(i)("Cpf_Cnpj")
+                    Dim Cpf_Cnpj As String = ds_Sat.Tables("tblgeradoxmlvenda").Rows(i)("Cpf_Cnpj").ToString
 
                     CodCaixa = ds_Sat.Tables("tblgeradoxmlvenda").Rows(i)("NumCadCaixa")
 
@@ -118,6 +120,7 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
                 conMov_Sat.Close()
             Catch ex As Exception
                 Ultima_Fala_Sat("Falha ao Buscar_Vendas.", "BuscarVendaSat")
+                conMov_Sat.Dispose()
             End Try
 
             Dim n As Integer = 0
@@ -130,7 +133,7 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
 
                     Dim CodigoVenda As String = ds_Sat.Tables("tblgeradoxmlvenda").Rows(i)("CodigoVenda")
                     Dim xmlGerado As String = ds_Sat.Tables("tblgeradoxmlvenda").Rows(i)("xmlGerado")
-                    Dim Cpf_Cnpj As String = ds_Sat.Tables("tblgeradoxmlvenda").Rows(i)("Cpf_Cnpj")
+                    Dim Cpf_Cnpj As String = ds_Sat.Tables("tblgeradoxmlvenda").Rows(i)("Cpf_Cnpj").ToString
 
                     CodCaixa = ds_Sat.Tables("tblgeradoxmlvenda").Rows(i)("NumCadCaixa")
 
@@ -199,6 +202,7 @@ and b.NomePc=c.NumeroPcTerminal"
                 conMov_Sat.Close()
             Catch ex As Exception
                 Ultima_Fala_Sat("Falha ao Buscar_Cancelamento.", "BuscarVendaSat")
+                conMov_Sat.Dispose()
             End Try
 
             Dim n As Integer = 0

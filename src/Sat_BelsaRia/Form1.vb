@@ -378,6 +378,7 @@ Public Class Form1
                 con_Sat.Close()
             Catch ex As Exception
                 Ultima_Fala_Sat("Falha ao carregarListaCaixas", "Form1")
+                con_Sat.Dispose()
             End Try
 
             i = 0
@@ -432,6 +433,8 @@ Public Class Form1
             Catch ex As Exception
                 Ultima_Fala_Sat("Falha ao inciar BuscaSatAtribuidi", "Form1")
                 Return False
+            Finally
+                con_Sat.Dispose()
             End Try
         Catch ex As Exception
         End Try
@@ -640,8 +643,8 @@ Public Class Form1
 
             If contadorItens > 0 Then
                 ' Drops the trailing three-character separator. For example, checked "1" and "3"
-                ' build "1','3','", which becomes "1','3".
-                strDetalhes.Remove(strDetalhes.Length - 3, 3)
+                ' build "1','3','", which becomes "1','3"; with none checked the list is "".
+                If strDetalhes.Length > 0 Then strDetalhes.Remove(strDetalhes.Length - 3, 3)
                 Dim Dados As String = strDetalhes.ToString()
                 My.Settings.Sat_PDVs_Monitorados = Dados
                 Try
@@ -670,7 +673,7 @@ Public Class Form1
             Next
 
             If contadorItens > 0 Then
-                strDetalhes.Remove(strDetalhes.Length - 3, 3)
+                If strDetalhes.Length > 0 Then strDetalhes.Remove(strDetalhes.Length - 3, 3)
                 Dim Dados As String = strDetalhes.ToString()
                 My.Settings.Sat_PDVs_Monitorados = Dados
                 Try

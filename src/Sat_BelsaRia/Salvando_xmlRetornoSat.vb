@@ -133,7 +133,9 @@ else
 
 select*from tblGeradoXmlVenda  (NOLOCK)  where CodigoVenda = @codigoVenda"
 
-        con_xmlRetorn = New SqlConnection(strCon_xmlRetorn)
+        ' A connection of its own: salvarXmlRetorno calls this while the one in the module field is
+        ' still open, and disposes that one afterwards.
+        Dim con_xmlRetorn As New SqlConnection(strCon_xmlRetorn)
         Cmd_xmlRetorn = New SqlCommand(strCmdSalvar_xmlRetorn, con_xmlRetorn)
         Cmd_xmlRetorn.Parameters.AddWithValue("@pCodigoVenda", CStr(CodigoVenda))
         Try

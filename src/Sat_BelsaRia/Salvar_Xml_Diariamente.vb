@@ -56,9 +56,9 @@ Module Salvar_Xml_Diariamente
         Return False
     End Function
     Private Function Mes_Atual()
-        ' Today goes through "dd/MM/yyyy" text and back, which parses correctly only under a
-        ' day-first culture. The month is not padded, giving Mes_3 rather than Mes_03.
-        Dim mesAtual As String = DateAndTime.Now.ToString("dd/MM/yyyy")
+        ' Today goes through the culture's short date text and back. The month is not padded,
+        ' giving Mes_3 rather than Mes_03.
+        Dim mesAtual As String = DateAndTime.Now.ToString("d")
         Dim D1 As Date = mesAtual
         Dim DataAtual As String = mesAtual
         Dim Hoje As Date = mesAtual

@@ -230,6 +230,7 @@ Public Class formBancoDados
             conn.Close()
 
         Catch ex As Exception
+            conn.Dispose()
             Return False
         End Try
 
@@ -435,8 +436,7 @@ update tblConfiguracaoSat set  Definicao = @Definicao where Descricao = @Nomecon
 
     ''' <summary>
     ''' Sim here and Sim in cbxEnviarEmailXml are mutually exclusive. Setting the other box to "Não"
-    ''' fires its handler, but that handler's Sim branch is skipped, so the two handlers do not
-    ''' loop. Picking "Não" directly saves nothing.
+    ''' fires its handler, which only saves that "Não", so the two handlers do not loop.
     ''' </summary>
     Private Sub cbxSalvarXmlDiaria_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbxSalvarXmlDiaria.SelectedIndexChanged
         If permitirEditar = "Sim" Then
@@ -447,6 +447,9 @@ update tblConfiguracaoSat set  Definicao = @Definicao where Descricao = @Nomecon
                 My.Settings.EnviarEmailXmlMensal = cbxEnviarEmailXml.Text
                 My.Settings.Save()
                 Button3.Focus()
+            Else
+                My.Settings.salvarXmlDiariamente = cbxSalvarXmlDiaria.Text
+                My.Settings.Save()
             End If
         End If
     End Sub
@@ -464,6 +467,9 @@ update tblConfiguracaoSat set  Definicao = @Definicao where Descricao = @Nomecon
                 My.Settings.salvarXmlDiariamente = cbxSalvarXmlDiaria.Text
                 My.Settings.Save()
                 Button3.Focus()
+            Else
+                My.Settings.EnviarEmailXmlMensal = cbxEnviarEmailXml.Text
+                My.Settings.Save()
             End If
         End If
     End Sub
