@@ -207,6 +207,8 @@ Public Class BancoDadosTests
         Executar("insert into tblCadastroCaixa (NumCadCaixa, NumeroPcTerminal, Monitorado, NomeSat) values ('1', 'CAIXA01', 'Sim', 'SAT Velho'), ('2', 'CAIXA02', '', ''), ('3', 'CAIXA03', NULL, NULL)")
         Executar("delete from tblSat")
         Executar("insert into tblSat (Codigo, NomeSat, Fabricante, NomeComputador) values ('5', 'SAT Loja', 'Kryptus', @p0)", Environment.MachineName)
+        Dim caixas = Function() Consultar("select NumCadCaixa, Monitorado, NomeSat from tblCadastroCaixa order by NumCadCaixa").Rows.Cast(Of DataRow)().
+                                    Select(Function(r) String.Join("|", r.ItemArray)).ToArray()
         Try
             tela.Show()
             tela.carregarListaCaixas()
@@ -217,9 +219,7 @@ Public Class BancoDadosTests
 
             Assert.Equal({"2','3"}, FecharCaixas(Sub() tela.btnSalvar.PerformClick()).ToArray())
 
-            Assert.Equal({"1||", "2|Sim|SAT Loja", "3|Sim|SAT Loja"},
-                         Consultar("select NumCadCaixa, Monitorado, NomeSat from tblCadastroCaixa order by NumCadCaixa").Rows.Cast(Of DataRow)().
-                             Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
+            Assert.Equal({"1||", "2|Sim|SAT Loja", "3|Sim|SAT Loja"}, caixas())
             Assert.Equal({False, True, True}, tela.lstPDVs.Items.Cast(Of ListViewItem).Select(Function(i) i.Checked).ToArray())
 
             ' Todos desmarcados: nenhum PDV fica monitorado, no banco e nas configurações.
@@ -227,9 +227,7 @@ Public Class BancoDadosTests
                 item.Checked = False
             Next
             Assert.Equal({""}, FecharCaixas(Sub() tela.btnSalvar.PerformClick()).ToArray())
-            Assert.Equal({"1||", "2||", "3||"},
-                         Consultar("select NumCadCaixa, Monitorado, NomeSat from tblCadastroCaixa order by NumCadCaixa").Rows.Cast(Of DataRow)().
-                             Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
+            Assert.Equal({"1||", "2||", "3||"}, caixas())
             Assert.Equal("", Config.Sat_PDVs_Monitorados)
         Finally
             Telas.Form1 = Nothing
