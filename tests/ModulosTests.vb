@@ -37,7 +37,7 @@ Public Class ModulosTests
 
     <Fact>
     Sub Falha_registrada_aparece_no_Log_App()
-        Ultima_Fala_Sat("Falha ao SalvarXmlRetorno", "Salvando_XmlRetornoSat")
+        Ultima_Falha_Sat("Falha ao SalvarXmlRetorno", "Salvando_XmlRetornoSat")
         Dim tela = Telas.Ultima_Falha
         tela.Show()
         Try

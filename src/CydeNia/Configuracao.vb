@@ -81,7 +81,7 @@ Public Class Configuracao
                 dataAdapter.Fill(ds, "tblEmails")
                 Tconsultar.Close()
             Catch Ex As Exception
-                Consultar_Status_Sat.Ultima_Fala_Sat("Erro função listaEmail: " & Ex.ToString & "", "Configuracao")
+                Consultar_Status_Sat.Ultima_Falha_Sat("Erro função listaEmail: " & Ex.ToString & "", "Configuracao")
             End Try
 
             ' Both lists are cleared above, so index addresses the item just added.
@@ -232,7 +232,7 @@ Public Class Configuracao
 
             Catch Ex As Exception
                 ' Connection and query errors go only to the log; the user sees no message.
-                Consultar_Status_Sat.Ultima_Fala_Sat("Erro função testar_Bando_Local: " & Ex.ToString & "", "Configuracao")
+                Consultar_Status_Sat.Ultima_Falha_Sat("Erro função testar_Bando_Local: " & Ex.ToString & "", "Configuracao")
             Finally
                 ' Disposing the connection also ends dr_Local, which is not closed separately.
                 con_Local.Dispose()
@@ -313,7 +313,7 @@ Public Class Configuracao
 
 
             Catch Ex As Exception
-                Consultar_Status_Sat.Ultima_Fala_Sat("Erro função testando_Bando_Local: " & Ex.ToString & "", "Configuracao")
+                Consultar_Status_Sat.Ultima_Falha_Sat("Erro função testando_Bando_Local: " & Ex.ToString & "", "Configuracao")
             Finally
                 con_Externo.Dispose()
             End Try
@@ -459,7 +459,7 @@ Servidor de saída (SMTP): mail.seuservidor.com | porta '?' | Tipo de conexão: 
                 MsgBox("E-mail editado com sucesso!")
                 Return True
             Catch ex As Exception
-                Consultar_Status_Sat.Ultima_Fala_Sat("Erro função editarEmail: " & ex.ToString & "", "Configuracao")
+                Consultar_Status_Sat.Ultima_Falha_Sat("Erro função editarEmail: " & ex.ToString & "", "Configuracao")
                 Return False
             Finally
                 con.Dispose()
@@ -553,7 +553,7 @@ INSERT INTO tblEmails
                 MsgBox("E-mail salvo com sucesso!")
                 Return True
             Catch ex As Exception
-                Consultar_Status_Sat.Ultima_Fala_Sat("Erro função inserirEmail: " & ex.ToString & "", "Configuracao")
+                Consultar_Status_Sat.Ultima_Falha_Sat("Erro função inserirEmail: " & ex.ToString & "", "Configuracao")
                 Return False
             Finally
                 con.Dispose()
@@ -886,7 +886,7 @@ www.suporte.example
                     dataAdapter.Fill(ds, "tblEmails")
                     Tconsultar.Close()
                 Catch Ex As Exception
-                    Consultar_Status_Sat.Ultima_Fala_Sat("Erro função selecionarEmail: " & Ex.ToString & "", "Configuracao")
+                    Consultar_Status_Sat.Ultima_Falha_Sat("Erro função selecionarEmail: " & Ex.ToString & "", "Configuracao")
                 End Try
 
                 Dim index As Integer = 0
@@ -955,7 +955,7 @@ www.suporte.example
                 dataAdapter.Fill(ds, "tblEmails")
                 Tconsultar.Close()
             Catch Ex As Exception
-                Consultar_Status_Sat.Ultima_Fala_Sat("Erro função selecionarEmail: " & Ex.ToString & "", "Configuracao")
+                Consultar_Status_Sat.Ultima_Falha_Sat("Erro função selecionarEmail: " & Ex.ToString & "", "Configuracao")
             End Try
 
             Dim index As Integer = 0

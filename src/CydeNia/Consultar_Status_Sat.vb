@@ -19,7 +19,7 @@ Module Consultar_Status_Sat
     ''' Mono um Save junto com o do relógio de Form1 (que grava a cada segundo) corrompe o
     ''' user.config, e o relógio grava a falha logo em seguida.
     ''' </summary>
-    Public Sub Ultima_Fala_Sat(mensagem, origem)
+    Public Sub Ultima_Falha_Sat(mensagem, origem)
         Try
             My.Settings.Sat_Ultima_Falha = Convert.ToString(origem) & ": " & Convert.ToString(mensagem)
             My.Settings.Sat_Ultima_Falha_Registrada = Now.ToString("dd/MM/yyyy HH:mm:ss")
@@ -54,7 +54,7 @@ Module Consultar_Status_Sat
                 Form1.lblStatus.Text = RetornoStatusSat
             End If
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao Consultar_Situacao_sat", "Consultar_Status_Sat")
+            Ultima_Falha_Sat("Falha ao Consultar_Situacao_sat", "Consultar_Status_Sat")
         End Try
     End Sub
 
@@ -73,7 +73,7 @@ where Situacao = 'Aguardando' and CodigoVenda in
             cmd.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao CorrigirSituacaoEnvio", "Consultar_Status_Sat")
+            Ultima_Falha_Sat("Falha ao CorrigirSituacaoEnvio", "Consultar_Status_Sat")
         Finally
             con.Dispose()
         End Try
@@ -125,7 +125,7 @@ and a.DataHoraAtualizacao >= @DataInicio and a.DataHoraAtualizacao <= @DataFim"
             Next
             Return True
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao Buscar_Vendas_Automaticas", "Consultar_Status_Sat")
+            Ultima_Falha_Sat("Falha ao Buscar_Vendas_Automaticas", "Consultar_Status_Sat")
         End Try
         Return False
     End Function

@@ -43,7 +43,7 @@ Module Dados_Empresa
                 Return True
             End If
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao Puxar_Dados_Empresa", "Dados_Empresa")
+            Ultima_Falha_Sat("Falha ao Puxar_Dados_Empresa", "Dados_Empresa")
         Finally
             con.Dispose()
         End Try

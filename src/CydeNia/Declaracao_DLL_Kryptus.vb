@@ -4,7 +4,7 @@ Namespace CydeNia
 ''' <summary>
 ''' Classe de declação da DLL principal
 ''' </summary>
-Module Declaracao_DDL_Kryptus
+Module Declaracao_DLL_Kryptus
 
     ''' <summary>
     ''' This file binds to the same fixed DLL path as the Elgin, Homologacao and Sefaz modules, so

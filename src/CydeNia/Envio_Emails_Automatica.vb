@@ -24,7 +24,7 @@ Module Envio_Emails_Automatica
 
                     If Configuracao.BotaoEnviarEmail() Then
                         FormArquivoXmlSatFiscal.limpar()
-                        Ultima_Fala_Sat("Arquivo xml Sat enviado com sucesso para o contador!", "Envio_Email_Automatica")
+                        Ultima_Falha_Sat("Arquivo xml Sat enviado com sucesso para o contador!", "Envio_Email_Automatica")
                         Registro_Envio_Email_Contador()
                         Return True
                     Else
@@ -35,7 +35,7 @@ Module Envio_Emails_Automatica
                 End If
             Else
                 FormArquivoXmlSatFiscal.limpar()
-                Ultima_Fala_Sat("Arquivo xml Sat enviado com sucesso para o contador!", "Envio_Email_Automatica")
+                Ultima_Falha_Sat("Arquivo xml Sat enviado com sucesso para o contador!", "Envio_Email_Automatica")
                 Return False
             End If
         Catch ex As Exception

@@ -79,7 +79,7 @@ Module Envio_de_Email
                 Configuracao.lblStatusEnvio.Text = "E-mail enviado com sucesso"
                 Configuracao.lblStatusEnvio.ForeColor = Color.Blue
             Catch ex As Exception
-                Ultima_Fala_Sat("Erro função EnviarEmailArquivosFiscaisSat: " & ex.ToString() & "", "Envio_de_Email")
+                Ultima_Falha_Sat("Erro função EnviarEmailArquivosFiscaisSat: " & ex.ToString() & "", "Envio_de_Email")
                 Configuracao.lblStatusEnvio.Text = "Falha ao enviar E-mail"
                 Configuracao.lblStatusEnvio.ForeColor = Color.Red
                 Return False
@@ -89,7 +89,7 @@ Module Envio_de_Email
                 Mensagem.Dispose()
             End Try
         Catch ex As Exception
-            Ultima_Fala_Sat("Erro função EnviarEmailArquivosFiscaisSat: " & ex.ToString() & "", "Envio_de_Email")
+            Ultima_Falha_Sat("Erro função EnviarEmailArquivosFiscaisSat: " & ex.ToString() & "", "Envio_de_Email")
             Configuracao.lblStatusEnvio.Text = "Falha ao enviar E-mail"
             Configuracao.lblStatusEnvio.ForeColor = Color.Red
             Return False

@@ -286,7 +286,7 @@ Public Class FormArquivoXmlSatFiscal
                 da.Fill(ds, "tblRetornoSatXml")
                 con.Close()
             Catch ex As Exception
-                Consultar_Status_Sat.Ultima_Fala_Sat("Erro função ReimprimirXmlRetorno: " & ex.ToString & "", "FormArquivoXmlSatFiscal")
+                Consultar_Status_Sat.Ultima_Falha_Sat("Erro função ReimprimirXmlRetorno: " & ex.ToString & "", "FormArquivoXmlSatFiscal")
             Finally
                 con.Dispose()
             End Try
@@ -332,11 +332,11 @@ Public Class FormArquivoXmlSatFiscal
                     lbArquivos.Items.Add(dir)
                     arquivos.Add(dir)
                 Catch ex As System.Security.SecurityException
-                    Consultar_Status_Sat.Ultima_Fala_Sat("Erro de segurança Contate o administrador de segurança da rede." & vbLf & vbLf & "Mensagem : " & ex.Message & vbLf & vbLf & "Detalhes (enviar ao suporte):" & vbLf & vbLf &
+                    Consultar_Status_Sat.Ultima_Falha_Sat("Erro de segurança Contate o administrador de segurança da rede." & vbLf & vbLf & "Mensagem : " & ex.Message & vbLf & vbLf & "Detalhes (enviar ao suporte):" & vbLf & vbLf &
                         ex.StackTrace & "", "FormArquivoXmlSatFiscal")
                     Return False
                 Catch ex As Exception
-                    Consultar_Status_Sat.Ultima_Fala_Sat("Você pode não ter permissão para ler o arquivo , ou  ele pode estar corrompido." & vbLf & vbLf & "Erro reportado : " & ex.Message & "", "FormArquivoXmlSatFiscal")
+                    Consultar_Status_Sat.Ultima_Falha_Sat("Você pode não ter permissão para ler o arquivo , ou  ele pode estar corrompido." & vbLf & vbLf & "Erro reportado : " & ex.Message & "", "FormArquivoXmlSatFiscal")
                     Return False
                 End Try
             Next
@@ -354,7 +354,7 @@ Public Class FormArquivoXmlSatFiscal
                 Return False
             End If
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Erro função ReimprimirXmlRetorno: " & ex.Message & "", "FormArquivoXmlSatFiscal")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Erro função ReimprimirXmlRetorno: " & ex.Message & "", "FormArquivoXmlSatFiscal")
         End Try
         contarArquivos = 0
         Return False
@@ -497,7 +497,7 @@ Public Class FormArquivoXmlSatFiscal
                 End If
             End If
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Ocorreu uma falha ao gerar Arquivi automatvicamente, feche o modulo e tente novamente!", "FormArquivoXmlSatFiscal")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Ocorreu uma falha ao gerar Arquivi automatvicamente, feche o modulo e tente novamente!", "FormArquivoXmlSatFiscal")
         End Try
         Return False
     End Function
@@ -530,7 +530,7 @@ Public Class FormArquivoXmlSatFiscal
                 System.IO.Directory.CreateDirectory(strDiretorioArmazenamento & "LOGS_ERRO")
             End If
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Erro função fncVerificaDiretorios!", "FormArquivoXmlSatFiscal")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Erro função fncVerificaDiretorios!", "FormArquivoXmlSatFiscal")
         End Try
 
         Return True
@@ -649,10 +649,10 @@ Public Class FormArquivoXmlSatFiscal
                         arquivos.Add(dir)
 
                     Catch ex As System.Security.SecurityException
-                        Consultar_Status_Sat.Ultima_Fala_Sat("Erro de segurança Contate o administrador de segurança da rede." & vbLf & vbLf & "Mensagem : " & ex.Message & "", "FormArquivoXmlSatFiscal")
+                        Consultar_Status_Sat.Ultima_Falha_Sat("Erro de segurança Contate o administrador de segurança da rede." & vbLf & vbLf & "Mensagem : " & ex.Message & "", "FormArquivoXmlSatFiscal")
 
                     Catch ex As Exception
-                        Consultar_Status_Sat.Ultima_Fala_Sat("Você pode não ter permissão para ler o arquivo , ou  ele pode estar corrompido." & vbLf & vbLf & "Erro reportado : " & ex.Message & "", "FormArquivoXmlSatFiscal")
+                        Consultar_Status_Sat.Ultima_Falha_Sat("Você pode não ter permissão para ler o arquivo , ou  ele pode estar corrompido." & vbLf & vbLf & "Erro reportado : " & ex.Message & "", "FormArquivoXmlSatFiscal")
 
                     End Try
                 Next
@@ -682,10 +682,10 @@ Public Class FormArquivoXmlSatFiscal
                 txtTelaImpressao.Text = txtTelaImpressao.Text & vbNewLine & "Os arquivos selecionados forma compactados " & vbNewLine & " na pasta :" & vbNewLine & " " & nomeArquivoZip & ""
                 Return True
             Catch ex As Exception
-                Consultar_Status_Sat.Ultima_Fala_Sat("Ocorreu um erro ao criar arquivo ZIP " & ex.Message & "", "FormArquivoXmlSatFiscal")
+                Consultar_Status_Sat.Ultima_Falha_Sat("Ocorreu um erro ao criar arquivo ZIP " & ex.Message & "", "FormArquivoXmlSatFiscal")
             End Try
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Erro função ProcessarCompactacaoZip", "FormArquivoXmlSatFiscal")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Erro função ProcessarCompactacaoZip", "FormArquivoXmlSatFiscal")
         End Try
         Return False
     End Function
@@ -712,10 +712,10 @@ Public Class FormArquivoXmlSatFiscal
                 lbArquivos.Items.Add(dir)
                 arquivos.Add(dir)
             Catch ex As System.Security.SecurityException
-                Consultar_Status_Sat.Ultima_Fala_Sat("Erro de segurança Contate o administrador de segurança da rede." & ex.Message & "", "FormArquivoXmlSatFiscal")
+                Consultar_Status_Sat.Ultima_Falha_Sat("Erro de segurança Contate o administrador de segurança da rede." & ex.Message & "", "FormArquivoXmlSatFiscal")
 
             Catch ex As Exception
-                Consultar_Status_Sat.Ultima_Fala_Sat("Você pode não ter permissão para ler o arquivo , ou  ele pode estar corrompido." & ex.Message & "", "FormArquivoXmlSatFiscal")
+                Consultar_Status_Sat.Ultima_Falha_Sat("Você pode não ter permissão para ler o arquivo , ou  ele pode estar corrompido." & ex.Message & "", "FormArquivoXmlSatFiscal")
             End Try
         Next
     End Sub

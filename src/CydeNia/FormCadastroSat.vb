@@ -88,7 +88,7 @@ Public Class FormCadastroSat
                     Return False
                 End If
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao consultarSatEmUso.", "formCadastroSat")
+                Ultima_Falha_Sat("Falha ao consultarSatEmUso.", "formCadastroSat")
                 MsgBox("Não foi possível conectar ao banco de dados, erro teste:" & vbCrLf & ex.ToString,
                    MsgBoxStyle.Information,
                    "Erro ao Conectar")
@@ -171,7 +171,7 @@ Public Class FormCadastroSat
                 iniciar()
                 Return True
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao salvarSat.", "formCadastroSat")
+                Ultima_Falha_Sat("Falha ao salvarSat.", "formCadastroSat")
                 MsgBox("Não foi possivel conectar ao banco de dados para Salvar Sat, erro:" & vbCrLf & ex.ToString,
                    MsgBoxStyle.Information,
                    "Erro ao Conectar")
@@ -237,7 +237,7 @@ Public Class FormCadastroSat
             da_Sat.Fill(dadoSat, "tblSat")
             conCarregarSat.Close()
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao carregar_Sat_Cadastrado.", "formCadastroSat")
+            Ultima_Falha_Sat("Falha ao carregar_Sat_Cadastrado.", "formCadastroSat")
             conCarregarSat.Dispose()
             Exit Sub
         End Try

@@ -9,7 +9,7 @@ Public Class FormCartoes
 
     ''' <summary>
     ''' Reloads the list from tblCartoes. Returns False whether the load succeeds or fails; failures
-    ''' are only reported through Ultima_Fala_Sat.
+    ''' are only reported through Ultima_Falha_Sat.
     ''' </summary>
     Function Carregar_cartoes()
         lstCartao.Items.Clear()
@@ -26,7 +26,7 @@ Public Class FormCartoes
             DataAD.Fill(DataS, "tblCartoes")
             SqlCon.Close()
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Carregar_Cartoes.", "formCartoes")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Carregar_Cartoes.", "formCartoes")
             SqlCon.Dispose()
             Return False
         End Try

@@ -500,7 +500,7 @@ Partial Public Class FormDetalhesXML
             con.Close()
 
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Erro função pesquisarXlmCanceladoBancoDados: " & ex.ToString & "", "FormDetalhesXML")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Erro função pesquisarXlmCanceladoBancoDados: " & ex.ToString & "", "FormDetalhesXML")
             Return False
         Finally
             con.Dispose()
@@ -605,7 +605,7 @@ Partial Public Class FormDetalhesXML
             con.Close()
 
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Erro função pesquisarXlmBancoDados: " & ex.ToString & "", "FormDetalhesXML")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Erro função pesquisarXlmBancoDados: " & ex.ToString & "", "FormDetalhesXML")
             Return False
         Finally
             con.Dispose()
@@ -951,7 +951,7 @@ Partial Public Class FormDetalhesXML
             con.Close()
 
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Erro função PesquisarDataXlmCanceladoBancoDados: " & ex.ToString & "", "FormDetalhesXML")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Erro função PesquisarDataXlmCanceladoBancoDados: " & ex.ToString & "", "FormDetalhesXML")
             Return False
         Finally
             con.Dispose()
@@ -1114,7 +1114,7 @@ Partial Public Class FormDetalhesXML
         Catch ex As Exception
             ' A failure is reported and Form1.pararApp is called before returning False. The
             ' Finally block disposes the connection whether the update succeeded or not.
-            Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Corrigir data Cupom xml.", "Salvar_Data_XML_BancoDados")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Corrigir data Cupom xml.", "Salvar_Data_XML_BancoDados")
             Form1.pararApp()
             Return False
 
@@ -1181,7 +1181,7 @@ Partial Public Class FormDetalhesXML
             Return True
 
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Ler_Lote_XML.", "FormXMLSatPendente")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Ler_Lote_XML.", "FormXMLSatPendente")
             Form1.pararApp()
             Return False
         Finally
@@ -1222,7 +1222,7 @@ Partial Public Class FormDetalhesXML
             con.Close()
 
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Erro função pesquisarDataXlmBancoDados: " & ex.ToString & "", "FormDetalhesXML")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Erro função pesquisarDataXlmBancoDados: " & ex.ToString & "", "FormDetalhesXML")
             Return False
         Finally
             con.Dispose()

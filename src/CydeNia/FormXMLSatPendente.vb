@@ -83,7 +83,7 @@ Public Class FormXMLSatPendente
             da.Fill(ds, "tblSatMansagemRetorno")
             con.Close()
         Catch ex As Exception
-            Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao CarregarListaSatPendente.", "FormXMLSatPendente")
+            Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao CarregarListaSatPendente.", "FormXMLSatPendente")
             con.Dispose()
             Exit Sub
         End Try
@@ -139,7 +139,7 @@ Public Class FormXMLSatPendente
             da.Fill(ds, "tblSatMansagemRetorno")
             con.Close()
         Catch ex As Exception
-            Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Automatica_Atualizar_XML.", "FormXMLSatPendente")
+            Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Automatica_Atualizar_XML.", "FormXMLSatPendente")
             con.Dispose()
         End Try
         Dim cont As Integer = 0
@@ -156,13 +156,13 @@ Public Class FormXMLSatPendente
                 Try
                     Call Ler_Lote_XML(codigovenda, RetornoSat, "", "")
                 Catch ex As Exception
-                    Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Ler_Lote_XML " & codigovenda & ".", "FormXMLSatPendente")
+                    Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Ler_Lote_XML " & codigovenda & ".", "FormXMLSatPendente")
                 End Try
 
                 cont = cont + 1
             Next count
         Catch ex As Exception
-            Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Automatica_Atualizar_XML.", "FormXMLSatPendente")
+            Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Automatica_Atualizar_XML.", "FormXMLSatPendente")
         End Try
         Return True
     End Function
@@ -189,7 +189,7 @@ Public Class FormXMLSatPendente
                 Try
                     Call Ler_Lote_XML(x0, x1, "", "")
                 Catch ex As Exception
-                    Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Ler_Lote_XML " & x0 & ".", "FormXMLSatPendente")
+                    Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Ler_Lote_XML " & x0 & ".", "FormXMLSatPendente")
                 End Try
                 cont1 = cont1 + 1
             Next
@@ -293,7 +293,7 @@ Public Class FormXMLSatPendente
 
                 Return True
             Catch ex As Exception
-                Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Ler_Lote_XML.", "FormXMLSatPendente")
+                Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Ler_Lote_XML.", "FormXMLSatPendente")
                 Call Form1.pararApp()
                 Return False
             Finally
@@ -329,7 +329,7 @@ Public Class FormXMLSatPendente
                 da.Fill(ds, "tblCancelamentoSatXml")
                 con.Close()
             Catch ex As Exception
-                Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Automaticamente_Atualizar_Cancelamento.", "FormXMLSatPendente")
+                Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Automaticamente_Atualizar_Cancelamento.", "FormXMLSatPendente")
                 con.Dispose()
             End Try
             Dim cont As Integer = 0
@@ -342,7 +342,7 @@ Public Class FormXMLSatPendente
 
             Next count
         Catch ex As Exception
-            Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Automatica_Atualizar_Cancelamento.", "FormXMLSatPendente")
+            Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Automatica_Atualizar_Cancelamento.", "FormXMLSatPendente")
         End Try
         Return True
     End Function
@@ -386,7 +386,7 @@ UPDATE tblProdVendido set Situacao=@Cancelado where CodigoVenda=@codigoVenda
             Cmd_SatPendente.ExecuteNonQuery()
             Return False
         Catch ex As Exception
-            Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao alterarStatus_Cancelamento.", "FormXMLSatPendente")
+            Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao alterarStatus_Cancelamento.", "FormXMLSatPendente")
             Call Form1.pararApp()
             Return False
         Finally
@@ -408,7 +408,7 @@ UPDATE tblProdVendido set Situacao=@Cancelado where CodigoVenda=@codigoVenda
         Try
             Call Ler_Lote_XML(codigovenda, RetornoSat, "", "")
         Catch ex As Exception
-            Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao Ler_Lote_XML " & codigovenda & ".", "FormXMLSatPendente")
+            Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Ler_Lote_XML " & codigovenda & ".", "FormXMLSatPendente")
         End Try
     End Sub
 End Class

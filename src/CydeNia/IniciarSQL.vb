@@ -32,7 +32,7 @@ Module IniciarSQL
                 mySC.WaitForStatus(ServiceControllerStatus.Running)
                 Console.WriteLine("The service is now " + mySC.Status.ToString())
             Catch ex As Exception
-                Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao teste.", "IniciarSQL")
+                Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao teste.", "IniciarSQL")
             End Try
         End If
 
@@ -81,7 +81,7 @@ Module IniciarSQL
 
             Return True
         Catch ex As Exception
-            Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao CarregarBancosEncontrados.", "IniciarSQL")
+            Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao CarregarBancosEncontrados.", "IniciarSQL")
             Return False
         Finally
             cmd1.Dispose()

@@ -63,7 +63,7 @@ Public Class Log_Sat
                 sqlDataAdpt.Fill(sqlDataSet, "tblSatMansagemRetorno")
                 sqlConexao.Close()
             Catch ex As Exception
-                Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao CarregarLogsSat 1º parte.", "Log_Sat")
+                Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao CarregarLogsSat 1º parte.", "Log_Sat")
                 sqlConexao.Dispose()
             End Try
 
@@ -81,7 +81,7 @@ Public Class Log_Sat
                 li = li + 1
             Next
         Catch ex As Exception
-            Call Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao CarregarLogsSat 2º parte.", "Log_Sat")
+            Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao CarregarLogsSat 2º parte.", "Log_Sat")
         End Try
     End Sub
 

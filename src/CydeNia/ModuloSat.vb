@@ -79,7 +79,7 @@ values
             Return True
         Catch ex As Exception
 
-            Ultima_Fala_Sat("Falha ao regstrar Retorno Sat " & " Falha: " & strCmdSalvar_Sat & " " & Operacao & "", "ModuloSat")
+            Ultima_Falha_Sat("Falha ao regstrar Retorno Sat " & " Falha: " & strCmdSalvar_Sat & " " & Operacao & "", "ModuloSat")
             Exit Try
         Finally
             con_Sat.Dispose()
@@ -117,7 +117,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
 
                 Catch ex As Exception
 
-                    Ultima_Fala_Sat("Falha ao registrar status de conexao: " & strCmdSalvar_Sat & " Registrar status de conexao ", "ModuloSat")
+                    Ultima_Falha_Sat("Falha ao registrar status de conexao: " & strCmdSalvar_Sat & " Registrar status de conexao ", "ModuloSat")
                     Exit Try
                 Finally
                     con_Sat.Dispose()
@@ -148,10 +148,10 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
 
                 Try
                     Dim Main As String = ""
-                    Ultima_Fala_Sat("Parou para Conferir StatusSat", "ModuloSat")
+                    Ultima_Falha_Sat("Parou para Conferir StatusSat", "ModuloSat")
                     Select Case FabricanteSat
                         Case "Kryptus"
-                            Main = Declaracao_DDL_Kryptus.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            Main = Declaracao_DLL_Kryptus.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Bematech"
                             Main = Declaracao_DLL_BemaSat.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Sefaz"
@@ -200,13 +200,13 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                     Dim MinFormatadoBCD = horaFormatadaBCD.Remove(0, 2).Substring(0, 2)
                     Dim HoraFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
 
-                    Ultima_Fala_Sat("Reiniciou para Conferir StatusSat", "ModuloSat")
+                    Ultima_Falha_Sat("Reiniciou para Conferir StatusSat", "ModuloSat")
 
 
                     numValido = ""
                     Venda_CancelUltimaVenda = 0
                 Catch ex As Exception
-                    Ultima_Fala_Sat("Falha ao ConferirStatusSat", "ModuloSat")
+                    Ultima_Falha_Sat("Falha ao ConferirStatusSat", "ModuloSat")
                     numValido = ""
                     Return False
                 End Try
@@ -234,10 +234,10 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
 
                 Try
                     Dim Main As String = ""
-                    Ultima_Fala_Sat("Parou para Conferir StatusSat", "ModuloSat")
+                    Ultima_Falha_Sat("Parou para Conferir StatusSat", "ModuloSat")
                     Select Case FabricanteSat
                         Case "Kryptus"
-                            Main = Declaracao_DDL_Kryptus.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            Main = Declaracao_DLL_Kryptus.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Bematech"
                             Main = Declaracao_DLL_BemaSat.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Sefaz"
@@ -278,7 +278,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                     Dim MinFormatadoBCD = horaFormatadaBCD.Remove(0, 2).Substring(0, 2)
                     Dim HoraFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
 
-                    Ultima_Fala_Sat("Reiniciou para Conferir StatusSat", "ModuloSat")
+                    Ultima_Falha_Sat("Reiniciou para Conferir StatusSat", "ModuloSat")
 
                     ' Device time (field 24) and local time are compared as yyyyMMddHHmmss
                     ' strings, so a difference of a single second is enough to trigger the clock
@@ -311,7 +311,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                     numValido = ""
                     Venda_CancelUltimaVenda = 0
                 Catch ex As Exception
-                    Ultima_Fala_Sat("Falha ao ConferirStatusSat", "ModuloSat")
+                    Ultima_Falha_Sat("Falha ao ConferirStatusSat", "ModuloSat")
                     numValido = ""
                     Return False
                 End Try
@@ -355,10 +355,10 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                     ' and the logging succeed or throw.
                     Form1.pararApp()
                     Try
-                        Ultima_Fala_Sat("Parou para cancelarVendaSat", "ModuloSat")
+                        Ultima_Falha_Sat("Parou para cancelarVendaSat", "ModuloSat")
                         Select Case FabricanteSat
                             Case "Kryptus"
-                                Main = Declaracao_DDL_Kryptus.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
+                                Main = Declaracao_DLL_Kryptus.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
                             Case "Bematech"
                                 Main = Declaracao_DLL_BemaSat.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
                             Case "Sefaz"
@@ -402,7 +402,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                     Dim SegFormatadoBCD = horaFormatadaBCD.Substring(0, 2)
                     Dim MinFormatadoBCD = horaFormatadaBCD.Remove(0, 2).Substring(0, 2)
                     Dim HoraFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
-                    Ultima_Fala_Sat("Reiniciou para Conferir StatusSat", "ModuloSat")
+                    Ultima_Falha_Sat("Reiniciou para Conferir StatusSat", "ModuloSat")
 
                     ' Codes other than 07000 mark the sale through alterarStatusCancelamento. Code
                     ' 07000 uses alterarStatusCancelamentoSat instead.
@@ -451,7 +451,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                     ultimoRetorno = "0"
                     Return False
                 Catch ex As Exception
-                    Ultima_Fala_Sat("Falha a cancelatVenda " & codigoVenda & "", "ModuloSat")
+                    Ultima_Falha_Sat("Falha a cancelatVenda " & codigoVenda & "", "ModuloSat")
                     numValido = ""
                     Complemento = 0
                     ultimoRetorno = "0"
@@ -553,7 +553,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                 End If
             End If
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao CompararNumero", "ModuloSat")
+            Ultima_Falha_Sat("Falha ao CompararNumero", "ModuloSat")
             FormMontagemSat.txtNuSessao.Text = "Falha"
             Return False
         Finally
@@ -587,7 +587,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
             con_Sat.Open()
             Cmd_Sat.ExecuteNonQuery()
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao SalvarNumeroSessa", "ModuloSat")
+            Ultima_Falha_Sat("Falha ao SalvarNumeroSessa", "ModuloSat")
             FormMontagemSat.txtNuSessao.Text = "Falha"
             Return False
         Finally
@@ -626,7 +626,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                         Try
                             Select Case FabricanteSat
                                 Case "Kryptus"
-                                    RetornoDll = Declaracao_DDL_Kryptus.ConsultarSAT(NumSessao)
+                                    RetornoDll = Declaracao_DLL_Kryptus.ConsultarSAT(NumSessao)
                                 Case "Bematech"
                                     RetornoDll = Declaracao_DLL_BemaSat.ConsultarSAT(NumSessao)
                                 Case "Sefaz"
@@ -705,7 +705,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                         ultimoRetornoMan = "0"
 
                     Catch ex As Exception
-                        Ultima_Fala_Sat("Falha ao consultar Man do sat", "ModuloSat")
+                        Ultima_Falha_Sat("Falha ao consultar Man do sat", "ModuloSat")
                         numValido = ""
                     End Try
                     numValido = ""
@@ -836,7 +836,7 @@ select @qtd as qtdEncontrada"
             End If
 
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao buscarSatMensagem", "ModuloSat")
+            Ultima_Falha_Sat("Falha ao buscarSatMensagem", "ModuloSat")
             Return False
         Finally
             con_Sat.Dispose()
@@ -873,10 +873,10 @@ select @qtd as qtdEncontrada"
                         Form1.pararApp()
                         Try
 
-                            Ultima_Fala_Sat("Parou para EnviarDadosVend " & codigoVenda & "", "ModuloSat")
+                            Ultima_Falha_Sat("Parou para EnviarDadosVend " & codigoVenda & "", "ModuloSat")
                             Select Case FabricanteSat
                                 Case "Kryptus"
-                                    Main = Declaracao_DDL_Kryptus.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
+                                    Main = Declaracao_DLL_Kryptus.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
                                 Case "Bematech"
                                     Main = Declaracao_DLL_BemaSat.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
                                 Case "Sefaz"
@@ -921,7 +921,7 @@ select @qtd as qtdEncontrada"
                         ' Runs for every reply that got this far, whatever its code.
                         CorrigirSituacaoEnvio()
 
-                        Ultima_Fala_Sat("Reiniciou EnviarDadosVend " & codigoVenda & "", "ModuloSat")
+                        Ultima_Falha_Sat("Reiniciou EnviarDadosVend " & codigoVenda & "", "ModuloSat")
                         If formBancoDados.cbxHabilitarTeset.Checked = True Then
                             MsgBox("Teste: " & ultimoRetornoEnviarDadosVend)
                         End If
@@ -988,7 +988,7 @@ select @qtd as qtdEncontrada"
                         ' Replies other than 06000 leave the Try here and end with False.
                         Exit Try
                     Catch ex As Exception
-                        Ultima_Fala_Sat("Falha ao EnviarDadosVend " & codigoVenda & "", "ModuloSat")
+                        Ultima_Falha_Sat("Falha ao EnviarDadosVend " & codigoVenda & "", "ModuloSat")
                         If My.Settings.Sat_HabilitarTeste = "Sim" Then
                             MsgBox("Erro ao Acessar a Função nivel 1 (EnviarDadosVenda)", MsgBoxStyle.Critical, "AVISO")
                         End If

@@ -78,7 +78,7 @@ Module SepararLoteXmlSat
             End Using
         Catch ex As Exception
             falhou = True
-            Ultima_Fala_Sat("Falha ao consultar chave " & chaveTexto & " em " & tabela & ": " & ex.Message, origem)
+            Ultima_Falha_Sat("Falha ao consultar chave " & chaveTexto & " em " & tabela & ": " & ex.Message, origem)
             Return False
         End Try
     End Function
@@ -99,7 +99,7 @@ Module SepararLoteXmlSat
                 Directory.CreateDirectory(CStr(pastaDestino))
             End If
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao ler o lote " & arquivoLote & ": " & ex.Message, "SepararLoteXmlSat")
+            Ultima_Falha_Sat("Falha ao ler o lote " & arquivoLote & ": " & ex.Message, "SepararLoteXmlSat")
             Exit Sub
         End Try
 
@@ -163,7 +163,7 @@ Module SepararLoteXmlSat
                     FormDetalhesXML.btnSalvarEmBD.Visible = True
                 End If
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao separar XML do lote " & lote & ": " & ex.Message, "SepararLoteXmlSat")
+                Ultima_Falha_Sat("Falha ao separar XML do lote " & lote & ": " & ex.Message, "SepararLoteXmlSat")
             End Try
         Next
 

@@ -160,7 +160,7 @@ and not exists (select*from tblRetornoSatXml (NOLOCK) a where a.codigovenda = b.
 
 
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao VerificarSatEmitidoENaoSalvoBanco: " & ex.Message & "", "VerificarSatEmitidoENaoSalvo")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao VerificarSatEmitidoENaoSalvoBanco: " & ex.Message & "", "VerificarSatEmitidoENaoSalvo")
         End Try
 
         Return False

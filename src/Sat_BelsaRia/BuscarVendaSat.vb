@@ -52,7 +52,7 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
                 da_Sat.Fill(ds_Sat, "tblgeradoxmlvenda")
                 conMov_Sat.Close()
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao Buscar_Vendas.", "BuscarVendaSat")
+                Ultima_Falha_Sat("Falha ao Buscar_Vendas.", "BuscarVendaSat")
                 conMov_Sat.Dispose()
             End Try
 
@@ -78,7 +78,7 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
                     n += 1
                 Next
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao Buscar_Vendas 1º parte.", "BuscarVendaSat")
+                Ultima_Falha_Sat("Falha ao Buscar_Vendas 1º parte.", "BuscarVendaSat")
 
             End Try
 
@@ -119,7 +119,7 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
                 da_Sat.Fill(ds_Sat, "tblgeradoxmlvenda")
                 conMov_Sat.Close()
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao Buscar_Vendas.", "BuscarVendaSat")
+                Ultima_Falha_Sat("Falha ao Buscar_Vendas.", "BuscarVendaSat")
                 conMov_Sat.Dispose()
             End Try
 
@@ -146,7 +146,7 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
 
                 Next
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao Buscar_Vendas 1º parte.", "BuscarVendaSat")
+                Ultima_Falha_Sat("Falha ao Buscar_Vendas 1º parte.", "BuscarVendaSat")
 
             End Try
 
@@ -201,7 +201,7 @@ and b.NomePc=c.NumeroPcTerminal"
                 da_Sat.Fill(ds_Sat, "tblRetornoSatXml")
                 conMov_Sat.Close()
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao Buscar_Cancelamento.", "BuscarVendaSat")
+                Ultima_Falha_Sat("Falha ao Buscar_Cancelamento.", "BuscarVendaSat")
                 conMov_Sat.Dispose()
             End Try
 
@@ -219,7 +219,7 @@ and b.NomePc=c.NumeroPcTerminal"
                     n += 1
                 Next
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao Buscar_Cancelamento 1º parte.", "BuscarVendaSat")
+                Ultima_Falha_Sat("Falha ao Buscar_Cancelamento 1º parte.", "BuscarVendaSat")
 
             End Try
 

@@ -17,7 +17,7 @@ Module Cancelamento
 
     ''' <summary>
     ''' Rewrites the file at localxmlSatCancel as a cancellation request for ChaveConsulta. It
-    ''' always returns True, because a failure is only logged through Ultima_Fala_Sat.
+    ''' always returns True, because a failure is only logged through Ultima_Falha_Sat.
     ''' </summary>
     Public Function carregarXmlCancel(ByVal ChaveConsulta, ByVal NumCadCaixa)
 
@@ -51,7 +51,7 @@ Module Cancelamento
             xml1.Save(localxmlSatCancel)
 
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao carregarXmlCancel.", "Cancelamento")
+            Ultima_Falha_Sat("Falha ao carregarXmlCancel.", "Cancelamento")
         End Try
         Return True
     End Function

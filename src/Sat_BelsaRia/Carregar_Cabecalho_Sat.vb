@@ -39,7 +39,7 @@ Module Carregar_Cabecalho_Sat
                     Return True
                 End If
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao BuscarSoftwareHouse.", "Carregar_Cabecalho_Sat")
+                Ultima_Falha_Sat("Falha ao BuscarSoftwareHouse.", "Carregar_Cabecalho_Sat")
                 Return False
             Finally
                 ' Finally also runs on the early Return True, so the connection is disposed on
@@ -79,7 +79,7 @@ Module Carregar_Cabecalho_Sat
 
                 End If
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao carregarCabecalhoSat.", "Carregar_Cabecalho_Sat")
+                Ultima_Falha_Sat("Falha ao carregarCabecalhoSat.", "Carregar_Cabecalho_Sat")
                 Return False
             Finally
                 con.Dispose()

@@ -119,7 +119,7 @@ Public Class Form1
                 Return True
             Catch ex As Exception
                 'Ultima_Falha
-                Ultima_Fala_Sat("Falha ao inciar Banco de dados", "Form1")
+                Ultima_Falha_Sat("Falha ao inciar Banco de dados", "Form1")
                 Return False
             End Try
         Catch ex As Exception
@@ -377,7 +377,7 @@ Public Class Form1
                 da_Sat.Fill(ds_Sat, "tblCadastroCaixa")
                 con_Sat.Close()
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao carregarListaCaixas", "Form1")
+                Ultima_Falha_Sat("Falha ao carregarListaCaixas", "Form1")
                 con_Sat.Dispose()
             End Try
 
@@ -431,7 +431,7 @@ Public Class Form1
                     Return False
                 End If
             Catch ex As Exception
-                Ultima_Fala_Sat("Falha ao inciar BuscaSatAtribuidi", "Form1")
+                Ultima_Falha_Sat("Falha ao inciar BuscaSatAtribuidi", "Form1")
                 Return False
             Finally
                 con_Sat.Dispose()
@@ -712,7 +712,7 @@ Public Class Form1
                     iniciar()
                     Return True
                 Catch ex As Exception
-                    Ultima_Fala_Sat("Falha ao SalvarPdvsMonitor", "Form1")
+                    Ultima_Falha_Sat("Falha ao SalvarPdvsMonitor", "Form1")
                     MsgBox("Não foi possivel conectar ao banco de dados para editar o pdv " & Dados & " monitorado, erro:" & vbNewLine & ex.ToString(), MsgBoxStyle.Information, "Erro ao Conectar")
                     Return False
                 Finally

@@ -40,7 +40,7 @@ Module Mod_Gerar_Id_Unico
             dr = Cmd.ExecuteReader()
 
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao gerar_Id_Unica.", "Mod_Gerar_Id_Unico")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao gerar_Id_Unica.", "Mod_Gerar_Id_Unico")
             con.Dispose()
             Return False
         End Try

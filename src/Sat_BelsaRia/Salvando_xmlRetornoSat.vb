@@ -75,7 +75,7 @@ Module Salvando_xmlRetornoSat
 
         Catch ex As Exception
             ' A database error is logged and the application is stopped. Nothing is retried.
-            Ultima_Fala_Sat("Falha ao SalvarXmlRetorno", "Salvando_XmlRetornoSat")
+            Ultima_Falha_Sat("Falha ao SalvarXmlRetorno", "Salvando_XmlRetornoSat")
             Form1.pararApp()
 
             Return False
@@ -146,7 +146,7 @@ select*from tblGeradoXmlVenda  (NOLOCK)  where CodigoVenda = @codigoVenda"
             Cmd_xmlRetorn.ExecuteNonQuery()
 
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao AlterarStatusCupomSat", "Salvando_XmlRetornoSat")
+            Ultima_Falha_Sat("Falha ao AlterarStatusCupomSat", "Salvando_XmlRetornoSat")
             Form1.pararApp()
 
             Return False
@@ -175,7 +175,7 @@ select*from tblGeradoXmlVenda  (NOLOCK)  where CodigoVenda = @codigoVenda"
             Cmd_xmlRetorn.ExecuteNonQuery()
 
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao AlterarStatusCancelamento", "Salvando_XmlRetornoSat")
+            Ultima_Falha_Sat("Falha ao AlterarStatusCancelamento", "Salvando_XmlRetornoSat")
             Form1.pararApp()
             Return False
         Finally
@@ -237,7 +237,7 @@ select*from tblGeradoXmlVenda  (NOLOCK)  where CodigoVenda = @codigoVenda"
         Catch ex As Exception
             ' Unlike the other methods, a failure here is only logged and the application keeps
             ' running.
-            Ultima_Fala_Sat("Falha ao SalvarXmlCancelamento", "Salvando_XmlRetornoSat")
+            Ultima_Falha_Sat("Falha ao SalvarXmlCancelamento", "Salvando_XmlRetornoSat")
             Return False
         Finally
 
@@ -264,7 +264,7 @@ select*from tblGeradoXmlVenda  (NOLOCK)  where CodigoVenda = @codigoVenda"
             Cmd_xmlRetorn.ExecuteNonQuery()
 
         Catch ex As Exception
-            Ultima_Fala_Sat("Falha ao AlterarStatsCancelamentoSat", "Salvando_XmlRetornoSat")
+            Ultima_Falha_Sat("Falha ao AlterarStatsCancelamentoSat", "Salvando_XmlRetornoSat")
             Form1.pararApp()
             Return False
         Finally

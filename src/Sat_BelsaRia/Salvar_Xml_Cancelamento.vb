@@ -145,7 +145,7 @@ Module Salvar_Xml_Cancelamento
 
         Catch ex As Exception
             ' Any insert error stops the application through Form1.pararApp.
-            Ultima_Fala_Sat("Falha ao Ler_Lote_XML.", "FormXMLSatPendente") : Form1.pararApp()
+            Ultima_Falha_Sat("Falha ao Ler_Lote_XML.", "FormXMLSatPendente") : Form1.pararApp()
             Return False
         Finally
             con_xmlRetorn.Dispose() : con_xmlRetorn.Dispose()

@@ -4,7 +4,7 @@ Module Salvar_Xml_Diariamente
 
     ''' <summary>
     ''' Always returns False, even after a successful save. Errors are only reported through
-    ''' Ultima_Fala_Sat.
+    ''' Ultima_Falha_Sat.
     ''' </summary>
     Private Function salvarXmlDiariamenteNaPasta(xmlsat, ChaveConsulta, Pasta)
 
@@ -14,7 +14,7 @@ Module Salvar_Xml_Diariamente
             XMLDataS.Save(NomeXml)
         Catch ex As Exception
             'caso o XML não gere terá o cupom impresso porem não terá como integrar
-            Ultima_Fala_Sat("Erro função salvarXmlDiariamenteNaPasta: " & ex.Message & "", "FormArquivoXmlSatFiscal")
+            Ultima_Falha_Sat("Erro função salvarXmlDiariamenteNaPasta: " & ex.Message & "", "FormArquivoXmlSatFiscal")
         End Try
         Return False
     End Function
@@ -50,7 +50,7 @@ Module Salvar_Xml_Diariamente
             End If
 
         Catch ex As Exception
-            Ultima_Fala_Sat("Ocorreu uma falha ao gerar Arquivi automatvicamente, feche o modulo e tente novamente!", "FormArquivoXmlSatFiscal")
+            Ultima_Falha_Sat("Ocorreu uma falha ao gerar Arquivi automatvicamente, feche o modulo e tente novamente!", "FormArquivoXmlSatFiscal")
         End Try
 
         Return False

@@ -144,7 +144,7 @@ Module Salvar_Xml_Venda
 
         Catch ex As Exception
             ' A failed insert halts the application through Form1.pararApp.
-            Ultima_Fala_Sat("Falha ao Ler_Lote_XML.", "FormXMLSatPendente") : Form1.pararApp()
+            Ultima_Falha_Sat("Falha ao Ler_Lote_XML.", "FormXMLSatPendente") : Form1.pararApp()
             Return False
         Finally
             con_xmlRetorn.Dispose() : con_xmlRetorn.Dispose()

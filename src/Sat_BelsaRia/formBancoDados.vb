@@ -50,7 +50,7 @@ Public Class formBancoDados
             End If
 
         Catch ex As Exception
-            Consultar_Status_Sat.Ultima_Fala_Sat("Falha ao verificar conexão com banco de dados.", "formBancoDados")
+            Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao verificar conexão com banco de dados.", "formBancoDados")
             MsgBox("Não foi possivel conectar ao banco de dados, erro: " & vbCrLf & ex.ToString, MsgBoxStyle.Information, "Erro ao Conectar")
 
         Finally
