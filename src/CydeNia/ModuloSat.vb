@@ -147,34 +147,32 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                 Dim Venda_CancelUltimaVenda As String = 0
 
                 Try
-                    Dim Main As String = ""
+                    Dim RetornoDll As String = ""
                     Ultima_Falha_Sat("Parou para Conferir StatusSat", "ModuloSat")
                     Select Case FabricanteSat
                         Case "Kryptus"
-                            Main = Declaracao_DLL_Kryptus.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            RetornoDll = Declaracao_DLL_Kryptus.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Bematech"
-                            Main = Declaracao_DLL_BemaSat.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            RetornoDll = Declaracao_DLL_BemaSat.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Sefaz"
-                            Main = Declaracao_DLL_Sefaz.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            RetornoDll = Declaracao_DLL_Sefaz.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Elgin"
-                            Main = Declaracao_DLL_Elgin.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            RetornoDll = Declaracao_DLL_Elgin.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Nitere"
-                            Main = Declaracao_DLL_Nitero.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            RetornoDll = Declaracao_DLL_Nitero.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Homologacao"
-                            Main = Declaracao_DLL_Homologacao_Sat.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            RetornoDll = Declaracao_DLL_Homologacao_Sat.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                     End Select
-                    statusSessao = Marshal.PtrToStringAnsi(Main)
+                    statusSessao = Marshal.PtrToStringAnsi(RetornoDll)
 
                     statusSessao = UTF8_Decode(statusSessao)
 
                     Dim DataHora As Date = Now
                     Dim Data As String = DataHora.ToString("yyyy-MM-dd")
                     Dim Hora As String = DataHora.ToString("HH:mm:ss")
-                    Dim Data_Conferir_StatusSat = Data
-                    Dim Hora_Conferir_StatusSat = Hora
                     ' The reply is logged before any field is read, so a short or malformed reply
                     ' is still stored when the splits below throw.
-                    Dim salcancelar = SalvarRetornoSat("0", statusSessao, FabricanteSat, "ConferirStatusSat", Data_Conferir_StatusSat, Hora_Conferir_StatusSat)
+                    SalvarRetornoSat("0", statusSessao, FabricanteSat, "ConferirStatusSat", Data, Hora)
 
                     ' Field 13 of the pipe-separated reply is stored as the connection state. A
                     ' reply with fewer than 14 fields throws here and the method returns False.
@@ -196,9 +194,9 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                     Dim MesFormatadoBCD = dataFormatadaBCD.Remove(0, 4).Substring(0, 2)
                     Dim DiaFormatadoBCD = dataFormatadaBCD.Remove(0, 6)
 
-                    Dim SegFormatadoBCD = horaFormatadaBCD.Substring(0, 2)
+                    Dim HoraFormatadoBCD = horaFormatadaBCD.Substring(0, 2)
                     Dim MinFormatadoBCD = horaFormatadaBCD.Remove(0, 2).Substring(0, 2)
-                    Dim HoraFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
+                    Dim SegFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
 
                     Ultima_Falha_Sat("Reiniciou para Conferir StatusSat", "ModuloSat")
 
@@ -233,32 +231,30 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                 Dim Venda_CancelUltimaVenda As String = 0
 
                 Try
-                    Dim Main As String = ""
+                    Dim RetornoDll As String = ""
                     Ultima_Falha_Sat("Parou para Conferir StatusSat", "ModuloSat")
                     Select Case FabricanteSat
                         Case "Kryptus"
-                            Main = Declaracao_DLL_Kryptus.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            RetornoDll = Declaracao_DLL_Kryptus.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Bematech"
-                            Main = Declaracao_DLL_BemaSat.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            RetornoDll = Declaracao_DLL_BemaSat.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Sefaz"
-                            Main = Declaracao_DLL_Sefaz.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            RetornoDll = Declaracao_DLL_Sefaz.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Elgin"
-                            Main = Declaracao_DLL_Elgin.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            RetornoDll = Declaracao_DLL_Elgin.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Nitere"
-                            Main = Declaracao_DLL_Nitero.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            RetornoDll = Declaracao_DLL_Nitero.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                         Case "Homologacao"
-                            Main = Declaracao_DLL_Homologacao_Sat.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
+                            RetornoDll = Declaracao_DLL_Homologacao_Sat.ConsultarStatusOperacional(NumSessao, CodigoDeAtivacaoSat)
                     End Select
-                    statusSessao = Marshal.PtrToStringAnsi(Main)
+                    statusSessao = Marshal.PtrToStringAnsi(RetornoDll)
 
                     statusSessao = UTF8_Decode(statusSessao)
 
                     Dim DataHora As Date = Now
                     Dim Data As String = DataHora.ToString("yyyy-MM-dd")
                     Dim Hora As String = DataHora.ToString("HH:mm:ss")
-                    Dim Data_Conferir_StatusSat = Data
-                    Dim Hora_Conferir_StatusSat = Hora
-                    Dim salcancelar = SalvarRetornoSat("0", statusSessao, FabricanteSat, "ConferirStatusSat", Data_Conferir_StatusSat, Hora_Conferir_StatusSat)
+                    SalvarRetornoSat("0", statusSessao, FabricanteSat, "ConferirStatusSat", Data, Hora)
 
                     FormMontagemSat.txtRetornSat.Text = statusSessao
 
@@ -274,9 +270,9 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                     Dim MesFormatadoBCD = dataFormatadaBCD.Remove(0, 4).Substring(0, 2)
                     Dim DiaFormatadoBCD = dataFormatadaBCD.Remove(0, 6)
 
-                    Dim SegFormatadoBCD = horaFormatadaBCD.Substring(0, 2)
+                    Dim HoraFormatadoBCD = horaFormatadaBCD.Substring(0, 2)
                     Dim MinFormatadoBCD = horaFormatadaBCD.Remove(0, 2).Substring(0, 2)
-                    Dim HoraFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
+                    Dim SegFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
 
                     Ultima_Falha_Sat("Reiniciou para Conferir StatusSat", "ModuloSat")
 
@@ -294,11 +290,11 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
 
                         Dim DataFinal = Dia & "/" & Mes & "/" & Ano
 
-                        Dim Seg = horaFormatada.Substring(0, 2)
+                        Dim Horas = horaFormatada.Substring(0, 2)
                         Dim Min = horaFormatada.Remove(0, 2).Substring(0, 2)
                         Dim Segundos = horaFormatada.Remove(0, 4)
 
-                        Dim HoraFinal = Seg & ":" & Min & ":" & Segundos
+                        Dim HoraFinal = Horas & ":" & Min & ":" & Segundos
 
                         Dim DataHoraFinal = DataFinal & " " & HoraFinal
 
@@ -349,7 +345,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                 ficheiro.WriteLine(If(xmlCancelamento_Local, ""))
                 ficheiro.Close()
                 Try
-                    Dim Main As String = ""
+                    Dim RetornoDll As String = ""
                     ' pararApp runs before the device call, and ReiniciarApp runs on both the
                     ' normal and the exception path. The app is restarted whether the device call
                     ' and the logging succeed or throw.
@@ -358,28 +354,26 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                         Ultima_Falha_Sat("Parou para cancelarVendaSat", "ModuloSat")
                         Select Case FabricanteSat
                             Case "Kryptus"
-                                Main = Declaracao_DLL_Kryptus.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
+                                RetornoDll = Declaracao_DLL_Kryptus.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
                             Case "Bematech"
-                                Main = Declaracao_DLL_BemaSat.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
+                                RetornoDll = Declaracao_DLL_BemaSat.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
                             Case "Sefaz"
-                                Main = Declaracao_DLL_Sefaz.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
+                                RetornoDll = Declaracao_DLL_Sefaz.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
                             Case "Elgin"
-                                Main = Declaracao_DLL_Elgin.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
+                                RetornoDll = Declaracao_DLL_Elgin.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
                             Case "Nitere"
-                                Main = Declaracao_DLL_Nitero.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
+                                RetornoDll = Declaracao_DLL_Nitero.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
                             Case "Homologacao"
-                                Main = Declaracao_DLL_Homologacao_Sat.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
+                                RetornoDll = Declaracao_DLL_Homologacao_Sat.CancelarUltimaVenda(NumSessao, CodigoDeAtivacaoSat, ChaveDeVendaCancel_Local, xmlCancelamento_Local)
                         End Select
-                        statusSessaoCancel = Marshal.PtrToStringAnsi(Main)
+                        statusSessaoCancel = Marshal.PtrToStringAnsi(RetornoDll)
 
                         statusSessaoCancel = UTF8_Decode(statusSessaoCancel)
 
                         Dim DataHora As Date = Now
                         Dim Data As String = DataHora.ToString("yyyy-MM-dd")
                         Dim Hora As String = DataHora.ToString("HH:mm:ss")
-                        Dim Data_CancelarVendaSat = Data
-                        Dim Hora_CancelarVendaSat = Hora
-                        SalvarRetornoSat(codigoVenda, statusSessaoCancel, FabricanteSat, "CancelarVendaSat", Data_CancelarVendaSat, Hora_CancelarVendaSat)
+                        SalvarRetornoSat(codigoVenda, statusSessaoCancel, FabricanteSat, "CancelarVendaSat", Data, Hora)
                         Form1.ReiniciarApp()
                     Catch ex As Exception
                         Form1.ReiniciarApp()
@@ -399,9 +393,9 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                     Dim MesFormatadoBCD = dataFormatadaBCD.Remove(0, 4).Substring(0, 2)
                     Dim DiaFormatadoBCD = dataFormatadaBCD.Remove(0, 6)
 
-                    Dim SegFormatadoBCD = horaFormatadaBCD.Substring(0, 2)
+                    Dim HoraFormatadoBCD = horaFormatadaBCD.Substring(0, 2)
                     Dim MinFormatadoBCD = horaFormatadaBCD.Remove(0, 2).Substring(0, 2)
-                    Dim HoraFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
+                    Dim SegFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
                     Ultima_Falha_Sat("Reiniciou para Conferir StatusSat", "ModuloSat")
 
                     ' Codes other than 07000 mark the sale through alterarStatusCancelamento. Code
@@ -420,7 +414,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                         Dim BaseCodigo As Byte() = Convert.FromBase64String(statusSessaoCancel.ToString.Split("|")(6).ToString)
                         Dim BaseChave As XElement = XElement.Parse(Encoding.UTF8.GetString(BaseCodigo))
 
-                        Dim BaseCodigoXMLCancelamento As String = statusSessaoCancel.ToString.Split("|")(8).ToString
+                        Dim ChaveConsultaCancelamento As String = statusSessaoCancel.ToString.Split("|")(8).ToString
                         Dim BaseChaveCodXMLCancelamento As String = BaseChave.ToString
 
                         Dim documento = BaseChave.CreateNavigator
@@ -432,8 +426,8 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                         totalvCFe = Replace(totalvCFe, ".", ",")
                         Dim assinaturaQRCODE As String = documento.SelectSingleNode("//assinaturaQRCODE").ToString
 
-                        XmlVendaSatDiario(BaseChaveCodXMLCancelamento, BaseCodigoXMLCancelamento)
-                        salvarXmlCancelamento(codigoVenda, BaseCodigoXMLCancelamento, "", BaseChaveCodXMLCancelamento, totalvCFe, nCFe)
+                        XmlVendaSatDiario(BaseChaveCodXMLCancelamento, ChaveConsultaCancelamento)
+                        salvarXmlCancelamento(codigoVenda, ChaveConsultaCancelamento, "", BaseChaveCodXMLCancelamento, totalvCFe, nCFe)
                         Complemento = 0
                         ultimoRetorno = "0"
                         Return True
@@ -526,7 +520,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
     End Function
 
     ''' <summary>
-    ''' Returns True only when NumSessao is absent from tblNumeroSessao and salvarNumeroSessa has
+    ''' Returns True only when NumSessao is absent from tblNumeroSessao and salvarNumeroSessao has
     ''' stored it. A number that is found, or any error, gives False. seNumeroOk is set to "ok" only
     ''' on success.
     ''' </summary>
@@ -547,7 +541,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
                 Return False
 
             Else
-                If salvarNumeroSessa() Then
+                If salvarNumeroSessao() Then
                     seNumeroOk = "ok"
                     Return True
                 End If
@@ -567,7 +561,7 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
     ''' 120 and is incremented before use, so after id 121 the next write goes to id 2. This is an
     ''' update, not an insert: if that id has no row, nothing is stored but True is still returned.
     ''' </summary>
-    Private Function salvarNumeroSessa()
+    Private Function salvarNumeroSessao()
 
         If contSessao > 120 Then
             contSessao = 1
@@ -663,11 +657,11 @@ where NomeSat = @NomeSat and Fabricante = @Fabricante"
 
                             Dim DataBCD = AnoFormatadoBCD & "-" & MesFormatadoBCD & "-" & DiaFormatadoBCD
 
-                            Dim SegFormatadoBCD = horaFormatadaBCD.Substring(0, 2)
+                            Dim HoraFormatadoBCD = horaFormatadaBCD.Substring(0, 2)
                             Dim MinFormatadoBCD = horaFormatadaBCD.Remove(0, 2).Substring(0, 2)
-                            Dim HoraFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
+                            Dim SegFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
 
-                            Dim HoraBCD = SegFormatadoBCD & ":" & MinFormatadoBCD & ":" & HoraFormatadoBCD
+                            Dim HoraBCD = HoraFormatadoBCD & ":" & MinFormatadoBCD & ":" & SegFormatadoBCD
 
                             SalvarRetornoSat("0", statusSessaoMan, FabricanteSat, "Man", DataBCD, HoraBCD)
                             FormMontagemSat.txtRetornSat.Text = statusSessaoMan
@@ -867,7 +861,7 @@ select @qtd as qtdEncontrada"
                         If formBancoDados.cbxHabilitarTeset.Checked = True Then
                             MsgBox("Teste: " & xmlGerar)
                         End If
-                        Dim Main As String = ""
+                        Dim RetornoDll As String = ""
                         ' The same stop and restart rule as in CancelarVendaSat applies around the
                         ' device call.
                         Form1.pararApp()
@@ -876,19 +870,19 @@ select @qtd as qtdEncontrada"
                             Ultima_Falha_Sat("Parou para EnviarDadosVend " & codigoVenda & "", "ModuloSat")
                             Select Case FabricanteSat
                                 Case "Kryptus"
-                                    Main = Declaracao_DLL_Kryptus.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
+                                    RetornoDll = Declaracao_DLL_Kryptus.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
                                 Case "Bematech"
-                                    Main = Declaracao_DLL_BemaSat.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
+                                    RetornoDll = Declaracao_DLL_BemaSat.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
                                 Case "Sefaz"
-                                    Main = Declaracao_DLL_Sefaz.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
+                                    RetornoDll = Declaracao_DLL_Sefaz.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
                                 Case "Elgin"
-                                    Main = Declaracao_DLL_Elgin.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
+                                    RetornoDll = Declaracao_DLL_Elgin.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
                                 Case "Nitere"
-                                    Main = Declaracao_DLL_Nitero.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
+                                    RetornoDll = Declaracao_DLL_Nitero.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
                                 Case "Homologacao"
-                                    Main = Declaracao_DLL_Homologacao_Sat.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
+                                    RetornoDll = Declaracao_DLL_Homologacao_Sat.EnviarDadosVenda(NumSessao, CodigoDeAtivacaoSat, xmlGerar)
                             End Select
-                            statusSessaoEnviarDadosVend = Marshal.PtrToStringAnsi(Main)
+                            statusSessaoEnviarDadosVend = Marshal.PtrToStringAnsi(RetornoDll)
 
                             statusSessaoEnviarDadosVend = UTF8_Decode(statusSessaoEnviarDadosVend)
 
@@ -914,9 +908,9 @@ select @qtd as qtdEncontrada"
                         Dim MesFormatadoBCD = dataFormatadaBCD.Remove(0, 4).Substring(0, 2)
                         Dim DiaFormatadoBCD = dataFormatadaBCD.Remove(0, 6)
 
-                        Dim SegFormatadoBCD = horaFormatadaBCD.Substring(0, 2)
+                        Dim HoraFormatadoBCD = horaFormatadaBCD.Substring(0, 2)
                         Dim MinFormatadoBCD = horaFormatadaBCD.Remove(0, 2).Substring(0, 2)
-                        Dim HoraFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
+                        Dim SegFormatadoBCD = horaFormatadaBCD.Remove(0, 4)
 
                         ' Runs for every reply that got this far, whatever its code.
                         CorrigirSituacaoEnvio()
@@ -939,8 +933,8 @@ select @qtd as qtdEncontrada"
                             Dim BaseCodigo As Byte() = Convert.FromBase64String(statusSessaoEnviarDadosVend.ToString.Split("|")(6).ToString)
                             Dim BaseChave As XElement = XElement.Parse(Encoding.UTF8.GetString(BaseCodigo))
 
-                            Dim BaseCodigoXML As String = statusSessaoEnviarDadosVend.ToString.Split("|")(8).ToString
-                            Dim BaseCodigoXMLVendaOk As String = statusSessaoEnviarDadosVend.ToString.Split("|")(9).ToString
+                            Dim ChaveConsulta As String = statusSessaoEnviarDadosVend.ToString.Split("|")(8).ToString
+                            Dim ValorCupom As String = statusSessaoEnviarDadosVend.ToString.Split("|")(9).ToString
                             Dim BaseChaveCodXML As String = BaseChave.ToString
 
                             Dim documento = BaseChave.CreateNavigator
@@ -960,11 +954,11 @@ select @qtd as qtdEncontrada"
 
                             Dim DataBCD = WAnoFormatadoBCD & "-" & WMesFormatadoBCD & "-" & WDiaFormatadoBCD
 
-                            Dim WSegFormatadoBCD = WhoraFormatadaBCD.Substring(0, 2)
+                            Dim WHoraFormatadoBCD = WhoraFormatadaBCD.Substring(0, 2)
                             Dim WMinFormatadoBCD = WhoraFormatadaBCD.Remove(0, 2).Substring(0, 2)
-                            Dim WHoraFormatadoBCD = WhoraFormatadaBCD.Remove(0, 4)
+                            Dim WSegFormatadoBCD = WhoraFormatadaBCD.Remove(0, 4)
 
-                            Dim HoraBCD = WSegFormatadoBCD & ":" & WMinFormatadoBCD & ":" & WHoraFormatadoBCD
+                            Dim HoraBCD = WHoraFormatadoBCD & ":" & WMinFormatadoBCD & ":" & WSegFormatadoBCD
 
                             Dim nCFe As String = documento.SelectSingleNode("//nCFe").ToString
                             Dim totalvCFe As String = documento.SelectSingleNode("//vCFe").ToString
@@ -974,8 +968,8 @@ select @qtd as qtdEncontrada"
 
                             Dim assinaturaQRCODE As String = documento.SelectSingleNode("//assinaturaQRCODE").ToString
 
-                            XmlVendaSatDiario(BaseChaveCodXML, BaseCodigoXML)
-                            salvarXmlRetorno(codigoVenda, BaseCodigoXML, CpfCnpj, BaseCodigoXMLVendaOk, BaseChaveCodXML, totalvCFe, nCFe, assinaturaQRCODE, DataBCD, HoraBCD)
+                            XmlVendaSatDiario(BaseChaveCodXML, ChaveConsulta)
+                            salvarXmlRetorno(codigoVenda, ChaveConsulta, CpfCnpj, ValorCupom, BaseChaveCodXML, totalvCFe, nCFe, assinaturaQRCODE, DataBCD, HoraBCD)
 
                             numValido = ""
                             ultimoRetornoEnviarDadosVend = "0"
