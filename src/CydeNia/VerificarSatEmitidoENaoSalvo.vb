@@ -86,11 +86,10 @@ and not exists (select*from tblRetornoSatXml (NOLOCK) a where a.codigovenda = b.
                 Dim DataHoraAtualizacao As String = ds.Tables("tblSatMansagemRetorno").Rows.Item(infos).Item("DataHoraAtualizacao")
                 ' NULL when the sale has no row (or no Cpf_Cnpj) in tblGeradoXmlVenda: read as "".
                 Dim Cpf_Cnpj As String = ds.Tables("tblSatMansagemRetorno").Rows.Item(infos).Item("Cpf_Cnpj").ToString()
-                Dim infos_retorno As String = Dados_Msg_Sat
 
                 ' RetornoSat is pipe-separated. Field 6 holds the base64 receipt XML, field 8 the
-                ' session number and field 9 the return text.
-                Dim conteudoRetorno As String = infos_retorno.ToString().Split("|")(6).ToString()
+                ' consultation key and field 9 the total value.
+                Dim conteudoRetorno As String = Dados_Msg_Sat.ToString().Split("|")(6).ToString()
 
                 Try
 
@@ -101,8 +100,8 @@ and not exists (select*from tblRetornoSatXml (NOLOCK) a where a.codigovenda = b.
                     ' one.
                     Dim XMLContentRetorno = XElement.Parse(System.Text.Encoding.UTF8.GetString(base64EncodedBytes))
 
-                    Dim numerosessaoRetorno As String = infos_retorno.ToString().Split("|")(8).ToString()
-                    Dim retornoSat As String = infos_retorno.ToString().Split("|")(9).ToString()
+                    Dim ChaveConsulta As String = Dados_Msg_Sat.ToString().Split("|")(8).ToString()
+                    Dim ValorCupom As String = Dados_Msg_Sat.ToString().Split("|")(9).ToString()
 
                     Dim xmlRetorno As String = XMLContentRetorno.ToString()
 
@@ -111,7 +110,6 @@ and not exists (select*from tblRetornoSatXml (NOLOCK) a where a.codigovenda = b.
                     Dim EmissaoData As String = nav.SelectSingleNode("//dEmi").ToString()
                     Dim EmissaoHora As String = nav.SelectSingleNode("//hEmi").ToString()
 
-                    Dim EmissaoHoraString = EmissaoHora
 
                     ' dEmi is read as yyyyMMdd and rewritten as yyyy-MM-dd.
                     Dim ano = EmissaoData.Substring(0, 4)
@@ -121,9 +119,9 @@ and not exists (select*from tblRetornoSatXml (NOLOCK) a where a.codigovenda = b.
                     Dim DatadeEmissaoSat As String = ano & "-" & mes & "-" & dia
 
                     ' hEmi is read as HHmmss, so 143005 becomes 14:30:05.
-                    Dim hora = EmissaoHoraString.Substring(0, 2)
-                    Dim minutos = EmissaoHoraString.Remove(0, 2).Substring(0, 2)
-                    Dim segundos = EmissaoHoraString.Remove(0, 4)
+                    Dim hora = EmissaoHora.Substring(0, 2)
+                    Dim minutos = EmissaoHora.Remove(0, 2).Substring(0, 2)
+                    Dim segundos = EmissaoHora.Remove(0, 4)
 
                     Dim HoradeEmissaoSat As String = hora & ":" & minutos & ":" & segundos
 
@@ -135,7 +133,7 @@ and not exists (select*from tblRetornoSatXml (NOLOCK) a where a.codigovenda = b.
 
                     Dim AssQrCodeCfeSat As String = nav.SelectSingleNode("//assinaturaQRCODE").ToString()
 
-                    Call salvarXmlRetorno(Codigovenda, numerosessaoRetorno, Cpf_Cnpj, retornoSat, xmlRetorno, valorCfe, numeroCfe, AssQrCodeCfeSat, DatadeEmissaoSat, HoradeEmissaoSat)
+                    Call salvarXmlRetorno(Codigovenda, ChaveConsulta, Cpf_Cnpj, ValorCupom, xmlRetorno, valorCfe, numeroCfe, AssQrCodeCfeSat, DatadeEmissaoSat, HoradeEmissaoSat)
 
                 Catch ex As Exception
 
