@@ -180,16 +180,16 @@ Public Class FormXMLSatPendente
                     ITENS(a) = lstXMLPendentes.Items(c).SubItems(a).Text
                 Next a
 
-                Dim x0 As String = ITENS(0)
-                Dim x1 As String = ITENS(1)
-                Dim x2 As String = ITENS(2)
-                Dim x3 As String = ITENS(3)
-                Dim x4 As String = ITENS(4)
+                Dim codigovenda As String = ITENS(0)
+                Dim RetornoSat As String = ITENS(1)
+                Dim NomeSat As String = ITENS(2)
+                Dim nomepc As String = ITENS(3)
+                Dim DataHoraAtualizacao As String = ITENS(4)
 
                 Try
-                    Call Ler_Lote_XML(x0, x1, "", "")
+                    Call Ler_Lote_XML(codigovenda, RetornoSat, "", "")
                 Catch ex As Exception
-                    Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Ler_Lote_XML " & x0 & ".", "FormXMLSatPendente")
+                    Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Ler_Lote_XML " & codigovenda & ".", "FormXMLSatPendente")
                 End Try
                 cont1 = cont1 + 1
             Next

@@ -10,8 +10,8 @@ Module Importar_Xml_ParaSistema
             Dim SalvaVendaXMl As Boolean = Salvar_Xml_Venda.Salvar_Venda_XML("", RetornoSat, "Sim", "Sim")
             Return True
         ElseIf SepararLoteXmlSat.ContarCancelamento(RetornoSat) > 0 Then
-            Dim SalvaVendaXMl As Boolean = Salvar_Xml_Cancelamento.Salvar_Cancelamento_XML("", RetornoSat, "Sim", "Sim")
-            If SalvaVendaXMl = True Then
+            Dim SalvaCancelamentoXml As Boolean = Salvar_Xml_Cancelamento.Salvar_Cancelamento_XML("", RetornoSat, "Sim", "Sim")
+            If SalvaCancelamentoXml = True Then
                 MsgBox("Xml Cancelamento incluido com sucesso!")
             End If
             Return True

@@ -73,18 +73,18 @@ Module IniciarSQL
 
         ' No database is named, so this only tests login to the server; the 3-second timeout makes
         ' an unreachable server fail quickly.
-        Dim cmd1 As New SqlConnection("server = " + My.Settings.Sat_Local_Servidor + "; uid = " + My.Settings.Sat_Usuario_Banco + "; pwd = " + My.Settings.Sat_Senha_Banco + "
+        Dim conTeste As New SqlConnection("server = " + My.Settings.Sat_Local_Servidor + "; uid = " + My.Settings.Sat_Usuario_Banco + "; pwd = " + My.Settings.Sat_Senha_Banco + "
 ; Min Pool Size=5;Max Pool Size=250; Connect Timeout=3")
         Try
 
-            cmd1.Open()
+            conTeste.Open()
 
             Return True
         Catch ex As Exception
             Call Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao CarregarBancosEncontrados.", "IniciarSQL")
             Return False
         Finally
-            cmd1.Dispose()
+            conTeste.Dispose()
         End Try
 
     End Function

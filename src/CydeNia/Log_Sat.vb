@@ -73,11 +73,10 @@ Public Class Log_Sat
             For i As Integer = 0 To sqlDataSet.Tables("tblSatMansagemRetorno").Rows.Count - 1
                 ' A null value in either column fails the String conversion and stops the list at
                 ' that row.
-                Dim ClasRazao As String = sqlDataSet.Tables("tblSatMansagemRetorno").Rows(i)("RetornoSat")
+                Dim retornoSat As String = sqlDataSet.Tables("tblSatMansagemRetorno").Rows(i)("RetornoSat")
                 Dim dataHora As String = sqlDataSet.Tables("tblSatMansagemRetorno").Rows(i)("DatahoraAtualizacao")
-                Dim ope As String = ClasRazao
                 lstLog.Items.Add(dataHora)
-                lstLog.Items(li).SubItems.Add(ope)
+                lstLog.Items(li).SubItems.Add(retornoSat)
                 li = li + 1
             Next
         Catch ex As Exception
