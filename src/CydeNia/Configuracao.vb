@@ -833,7 +833,7 @@ www.suporte.example
             lblStatusEnvio.Visible = True
             lblStatusEnvio.Text = "Envio de E-mail em andamento"
             lblStatusEnvio.ForeColor = Color.Yellow
-            If Envio_de_Email.EnviarEmailArquivosFisacaisSat(LocalArquivoAnexo("ArquivoSat"), Envio_de_Email.EmailRemetenteII, Envio_de_Email.SenhaRemetenteII, Envio_de_Email.HostRemetenteII, Envio_de_Email.PortaRemetenteII, Envio_de_Email.IdentificacaoRemetenteII, txtDestino.Text, txtAssunto.Text, txtNome.Text, txtMensagem.Text, Dados_Empresa.cadastro_Dados_Empresa) Then
+            If Envio_de_Email.EnviarEmailArquivosFiscaisSat(LocalArquivoAnexo("ArquivoSat"), Envio_de_Email.EmailRemetenteII, Envio_de_Email.SenhaRemetenteII, Envio_de_Email.HostRemetenteII, Envio_de_Email.PortaRemetenteII, Envio_de_Email.IdentificacaoRemetenteII, txtDestino.Text, txtAssunto.Text, txtNome.Text, txtMensagem.Text, Dados_Empresa.cadastro_Dados_Empresa) Then
 
 
                 Return True

@@ -31,7 +31,7 @@ Module Envio_de_Email
     Public POP_Server_Port As String
 
     'FUNÇÃO DE ENVIO COM ANEXO DO FORNECEDOR *********************************************************
-    Public Function EnviarEmailArquivosFisacaisSat(ArquivoAnexo, EmailRemetente, _
+    Public Function EnviarEmailArquivosFiscaisSat(ArquivoAnexo, EmailRemetente, _
     SenhaRemetente, HostRemetente, PortaRemetente, IdentificacaoRemetente,
     EmailDestino, AssuntoEmail, NomePessoaDestinatario, MensagemEmail, AssinaturaEmail)
 
@@ -54,10 +54,10 @@ Module Envio_de_Email
             Smtp.EnableSsl = True      'Se o SMTP pede 'Senha de aplicativo' ou 'Criptografia SSL'
             Mensagem.From = New System.Net.Mail.MailAddress(IdentificacaoRemetente)
             'pode ser adicionado vários destinatários separados por vírgula
-            Dim Detinarios As String = EmailDestino.ToString()
+            Dim Destinatarios As String = EmailDestino.ToString()
             ' Split on commas only; an empty entry, such as one left by a trailing comma, makes
             ' To.Add throw.
-            Dim emails() As String = Detinarios.Split(","c)
+            Dim emails() As String = Destinatarios.Split(","c)
             ' The Byte counter allows at most 256 addresses.
             For i As Byte = 0 To emails.Length - 1
                 Mensagem.To.Add(emails(i))

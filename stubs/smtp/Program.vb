@@ -1,6 +1,6 @@
 ' Stand-in mail server for this program's development and tests. It is NOT a real mail server and
 ' never relays anything: it stands in for the SMTP host configured in tblEmails (SmtpServerHost /
-' smtpServerPort) so that Envio_de_Email.EnviarEmailArquivosFisacaisSat, which uses
+' smtpServerPort) so that Envio_de_Email.EnviarEmailArquivosFiscaisSat, which uses
 ' System.Net.Mail.SmtpClient with EnableSsl = True (STARTTLS) and a NetworkCredential, can send to
 ' 127.0.0.1 and a test can read back what was sent.
 '
