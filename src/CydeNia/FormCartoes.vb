@@ -23,7 +23,7 @@ Public Class FormCartoes
         Try
             SqlCon.Open()
             DataAD.SelectCommand = SqlQuery
-            DataAD.Fill(DataS, "tblCartoes")
+            DataAD.Fill(DataS, TABELA)
             SqlCon.Close()
         Catch ex As Exception
             Consultar_Status_Sat.Ultima_Falha_Sat("Falha ao Carregar_Cartoes.", "formCartoes")
