@@ -62,7 +62,7 @@ Partial Public Class FormDetalhesXML
             mDocumento = New XmlDocument
         End If
 
-        ' A read or parse error here propagates to Buscar_Arqivos_Pasta, which skips that file
+        ' A read or parse error here propagates to Buscar_Arquivos_Pasta, which skips that file
         ' without adding it to lbArquivos. Read as UTF-8, like a single file.
         Dim conteudoArquivo = File.ReadAllText(Nome_Arquivo, Encoding.UTF8)
         mDocumento.LoadXml(conteudoArquivo)
@@ -182,8 +182,8 @@ Partial Public Class FormDetalhesXML
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     '''''''''''''''''''''''''''''INICIO  SEPARAR CUPOM VENDA''''''''''
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-    Public Sub Verificar_Seguencia_Xml_lote()
-        ' Same walk as Verificar_Seguecia_Xml, but over column 3 (Nº Documento) of
+    Public Sub Verificar_Sequencia_Xml_Lote()
+        ' Same walk as Verificar_Sequencia_Xml, but over column 3 (Nº Documento) of
         ' lstSepararVenda, compared with the padded number. A number absent from the sales list is
         ' not counted as missing when Consultar_ExtratoCancelados finds it in the cancellation
         ' list. The loop ends only when every row has matched some padded number. Duplicated
@@ -308,15 +308,15 @@ Partial Public Class FormDetalhesXML
 
             Exit Sub
         End If
-        Buscar_Arqivos_Pasta()
+        Buscar_Arquivos_Pasta()
 
-        Verificar_Seguencia_Xml_lote()
+        Verificar_Sequencia_Xml_Lote()
 
-        ' Iniciar_Espera runs once per file inside Buscar_Arqivos_Pasta, while this single
+        ' Iniciar_Espera runs once per file inside Buscar_Arquivos_Pasta, while this single
         ' Finalizar_espera runs even when the dialog was cancelled.
         Aguarde_Em_Andamento.Finalizar_espera()
     End Sub
-    Public Sub Buscar_Arqivos_Pasta()
+    Public Sub Buscar_Arquivos_Pasta()
 
         Dim dlg As OpenFileDialog = New OpenFileDialog()
         dlg.Multiselect = True
@@ -426,18 +426,18 @@ Partial Public Class FormDetalhesXML
         Me.lblQtdFaltaXmlSql.Text = 0
         If Me.ckbXmlTodos.Checked = True Then
 
-            pesquisarXlmBancoDados()
-            pesquisarXlmCanceladoBancoDados()
-            Verificar_Seguecia_Xml()
+            pesquisarXmlBancoDados()
+            pesquisarXmlCanceladoBancoDados()
+            Verificar_Sequencia_Xml()
         ElseIf Me.ckbXmlCancelado.Checked = True Then
 
-            pesquisarXlmCanceladoBancoDados()
-            Verificar_Seguecia_Xml()
+            pesquisarXmlCanceladoBancoDados()
+            Verificar_Sequencia_Xml()
 
         ElseIf Me.ckbXmlVenda.Checked = True Then
 
-            pesquisarXlmBancoDados()
-            Verificar_Seguecia_Xml()
+            pesquisarXmlBancoDados()
+            Verificar_Sequencia_Xml()
         Else
             MsgBox("Selecione: Todos(Venda e cancelado) ou Venda ou Cancelado. Automaticamente será selecionado Todos!")
             Me.ckbXmlTodos.Checked = True
@@ -463,7 +463,7 @@ Partial Public Class FormDetalhesXML
         Me.lblQtdVenda.Text = "0"
         ''''''FIM lista_XML BANCO DE DADOS
     End Sub
-    Public Function pesquisarXlmCanceladoBancoDados()
+    Public Function pesquisarXmlCanceladoBancoDados()
         ' The picker text is parsed back with the current culture, and only the date part is used
         ' in the bounds.
         Dim inicio As Date = dtpInicioXmlBD.Text
@@ -517,7 +517,7 @@ Partial Public Class FormDetalhesXML
 
         ' The running total starts from the value on the label, which Iniciar_Lista_XmlBancoDados
         ' resets to "0,00" before each search.
-        Dim Vlricms As Double = Me.lblVlrCancelamento.Text
+        Dim valorTotal As Double = Me.lblVlrCancelamento.Text
 
         Dim qtdCancelado As Integer = 0
         For x As Integer = 0 To ds.Tables("tblCancelamentoSatXml").Rows.Count - 1
@@ -552,27 +552,27 @@ Partial Public Class FormDetalhesXML
             nodo = nav.SelectSingleNode("/CFe/infCFe")
 
 
-            Dim nodoICMS As XPath.XPathNavigator
-            nodoICMS = nav.SelectSingleNode("//vCFe")
+            Dim nodoVCFe As XPath.XPathNavigator
+            nodoVCFe = nav.SelectSingleNode("//vCFe")
             ' The decimal point from the XML is swapped for a comma before the implicit conversion
             ' to Double, so this assumes a culture whose decimal separator is a comma: "12.50"
-            ' becomes "12,50" and reads as 12.5. If the XML has no vCFe element, nodoICMS is
+            ' becomes "12,50" and reads as 12.5. If the XML has no vCFe element, nodoVCFe is
             ' Nothing and ToString throws.
-            Dim Icms As Double = Replace(nodoICMS.ToString(), ".", ",")
+            Dim valorCFe As Double = Replace(nodoVCFe.ToString(), ".", ",")
             ' N2 gives two decimals with the group separators of the current culture.
-            lstXmlBD.Items(contador).SubItems.Add(Icms.ToString("N2"))
-            Vlricms = Vlricms + Icms
+            lstXmlBD.Items(contador).SubItems.Add(valorCFe.ToString("N2"))
+            valorTotal = valorTotal + valorCFe
             qtdCancelado = qtdCancelado + 1
 
             contador = contador + 1
 
         Next
-        Me.lblVlrCancelamento.Text = Vlricms.ToString("N2")
+        Me.lblVlrCancelamento.Text = valorTotal.ToString("N2")
         Me.lblQtdCancelamento.Text = qtdCancelado
         Return False
     End Function
 
-    Public Function pesquisarXlmBancoDados()
+    Public Function pesquisarXmlBancoDados()
 
         Dim inicio As Date = dtpInicioXmlBD.Text
         Dim fim As Date = dtpFimXmlBD.Text
@@ -620,7 +620,7 @@ Partial Public Class FormDetalhesXML
         Next
 
 
-        Dim Vlricms As Double = Me.lblVlrVenda.Text
+        Dim valorTotal As Double = Me.lblVlrVenda.Text
 
         Dim qtdVenda As Integer = 0
         For x As Integer = 0 To ds.Tables("tblRetornoSatXml").Rows.Count - 1
@@ -651,17 +651,17 @@ Partial Public Class FormDetalhesXML
             nodo = nav.SelectSingleNode("/CFe/infCFe")
 
 
-            Dim nodoICMS As XPath.XPathNavigator
-            nodoICMS = nav.SelectSingleNode("//vCFe")
-            Dim Icms As Double = Replace(nodoICMS.ToString(), ".", ",")
-            lstXmlBD.Items(contador).SubItems.Add(Icms.ToString("N2"))
-            Vlricms = Vlricms + Icms
+            Dim nodoVCFe As XPath.XPathNavigator
+            nodoVCFe = nav.SelectSingleNode("//vCFe")
+            Dim valorCFe As Double = Replace(nodoVCFe.ToString(), ".", ",")
+            lstXmlBD.Items(contador).SubItems.Add(valorCFe.ToString("N2"))
+            valorTotal = valorTotal + valorCFe
             qtdVenda = qtdVenda + 1
 
             contador = contador + 1
 
         Next
-        Me.lblVlrVenda.Text = Vlricms.ToString("N2")
+        Me.lblVlrVenda.Text = valorTotal.ToString("N2")
         Me.lblQtdVenda.Text = qtdVenda
         Return False
 
@@ -716,7 +716,7 @@ Partial Public Class FormDetalhesXML
             End If
         End If
     End Sub
-    Public Sub Verificar_Seguecia_Xml()
+    Public Sub Verificar_Sequencia_Xml()
         ' Walks receipt numbers upward from 0 and, for each one, scans every row of lstXmlBD.
         ' Matching rows turn blue, and the first match writes INICIO. Once a start exists, a
         ' number with no row in a full pass is listed as missing. Numbers below the first match
@@ -740,7 +740,7 @@ Partial Public Class FormDetalhesXML
         Dim contadorl As Integer = 0
         Dim primeiroNumeroderetorno As String = ""
         Dim contItem As Integer = 0
-        Dim quit As String = ""
+        Dim achou As String = ""
         Dim contadorFalta As Integer = 0
         Do
             Dim existe As String = ""
@@ -754,14 +754,14 @@ Partial Public Class FormDetalhesXML
                 End If
                 primeiroNumeroderetorno = "sim"
                 existe = "sim"
-                quit = "sim"
+                achou = "sim"
             Else
                 existe = ""
             End If
             contItem = contItem + 1
             If QtdItems = contItem Then
                 If primeiroNumeroderetorno = "sim" Then
-                    If (quit = "") Then
+                    If (achou = "") Then
                         txtExtratosFaltando.Text = txtExtratosFaltando.Text & " Falta: " & extrato & ","
                         contadorFalta = contadorFalta + 1
                     End If
@@ -770,7 +770,7 @@ Partial Public Class FormDetalhesXML
                 contItem = 0
                 contador = contador + 1
                 extrato = encontrarNumeroExtrato(contador)
-                quit = ""
+                achou = ""
 
 
             End If
@@ -844,7 +844,7 @@ Partial Public Class FormDetalhesXML
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Aguarde_Em_Andamento.Iniciar_Espera()
-        Verificar_Seguecia_Xml()
+        Verificar_Sequencia_Xml()
         Aguarde_Em_Andamento.Finalizar_espera()
     End Sub
 
@@ -916,10 +916,10 @@ Partial Public Class FormDetalhesXML
         Iniciar_Lista_Data_Xml()
 
 
-        pesquisarDataXlmBancoDados()
-        PesquisarDataXlmCanceladoBancoDados()
+        pesquisarDataXmlBancoDados()
+        PesquisarDataXmlCanceladoBancoDados()
     End Sub
-    Public Function PesquisarDataXlmCanceladoBancoDados()
+    Public Function PesquisarDataXmlCanceladoBancoDados()
         Dim inicio As Date = dtpCorrecaoInicio.Text
         Dim fim As Date = dtpCorrecaoFim.Text
 
@@ -966,7 +966,7 @@ Partial Public Class FormDetalhesXML
         Next
 
 
-        Dim Vlricms As Double = Me.lblVlrCancelamento.Text
+        Dim valorTotal As Double = Me.lblVlrCancelamento.Text
 
         Dim qtdCancelado As Integer = 0
         For x As Integer = 0 To ds.Tables("tblCancelamentoSatXml").Rows.Count - 1
@@ -993,11 +993,11 @@ Partial Public Class FormDetalhesXML
             nodo = nav.SelectSingleNode("/CFe/infCFe")
 
 
-            Dim nodoICMS As XPath.XPathNavigator
-            nodoICMS = nav.SelectSingleNode("//vCFe")
-            Dim Icms As Double = Replace(nodoICMS.ToString(), ".", ",")
-            lstDataAtualizada.Items(contador).SubItems.Add(Icms.ToString("N2"))
-            Vlricms = Vlricms + Icms
+            Dim nodoVCFe As XPath.XPathNavigator
+            nodoVCFe = nav.SelectSingleNode("//vCFe")
+            Dim valorCFe As Double = Replace(nodoVCFe.ToString(), ".", ",")
+            lstDataAtualizada.Items(contador).SubItems.Add(valorCFe.ToString("N2"))
+            valorTotal = valorTotal + valorCFe
             qtdCancelado = qtdCancelado + 1
 
             contador = contador + 1
@@ -1023,9 +1023,7 @@ Partial Public Class FormDetalhesXML
                     conteudoxml(contador2) = lstDataAtualizada.Items(x).SubItems(contador2).Text
                     contador2 = contador2 + 1
                 Loop Until contador2 > 4
-                Dim conteudoRetornoSat As String
-                conteudoRetornoSat = conteudoxml(0)
-                SepararVendacancelamento(conteudoRetornoSat)
+                SepararVendacancelamento(conteudoxml(0))
 
             Next
 
@@ -1037,9 +1035,7 @@ Partial Public Class FormDetalhesXML
     ''' </summary>
     Private Sub SepararVendacancelamento(ByVal RetornoSat)
 
-        Dim _QtdCupom As Double = SepararLoteXmlSat.ContarVenda(RetornoSat)
-
-        If _QtdCupom > 0 Then
+        If SepararLoteXmlSat.ContarVenda(RetornoSat) > 0 Then
             Salvar_Data_XML_BancoDados(RetornoSat)
 
         ElseIf SepararLoteXmlSat.ContarCancelamento(RetornoSat) > 0 Then
@@ -1192,7 +1188,7 @@ Partial Public Class FormDetalhesXML
     End Function
 
 
-    Public Function pesquisarDataXlmBancoDados()
+    Public Function pesquisarDataXmlBancoDados()
 
         Dim inicio As Date = dtpCorrecaoInicio.Text
         Dim fim As Date = dtpCorrecaoFim.Text
@@ -1237,7 +1233,7 @@ Partial Public Class FormDetalhesXML
         Next
 
 
-        Dim Vlricms As Double = Me.lblVlrVenda.Text
+        Dim valorTotal As Double = Me.lblVlrVenda.Text
 
         Dim qtdVenda As Integer = 0
         For x As Integer = 0 To ds.Tables("tblRetornoSatXml").Rows.Count - 1
@@ -1267,11 +1263,11 @@ Partial Public Class FormDetalhesXML
             nodo = nav.SelectSingleNode("/CFe/infCFe")
 
 
-            Dim nodoICMS As XPath.XPathNavigator
-            nodoICMS = nav.SelectSingleNode("//vCFe")
-            Dim Icms As Double = Replace(nodoICMS.ToString(), ".", ",")
-            lstDataAtualizada.Items(contador).SubItems.Add(Icms.ToString("N2"))
-            Vlricms = Vlricms + Icms
+            Dim nodoVCFe As XPath.XPathNavigator
+            nodoVCFe = nav.SelectSingleNode("//vCFe")
+            Dim valorCFe As Double = Replace(nodoVCFe.ToString(), ".", ",")
+            lstDataAtualizada.Items(contador).SubItems.Add(valorCFe.ToString("N2"))
+            valorTotal = valorTotal + valorCFe
             qtdVenda = qtdVenda + 1
 
             contador = contador + 1
