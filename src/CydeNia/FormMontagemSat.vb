@@ -156,11 +156,11 @@ Public Class FormMontagemSat
         Dim stamp6 As XmlNodeList = xmlrequest.SelectNodes("CFe/infCFe/infAdic/obsFisco")
 
         For Each itemxml As XmlElement In stamp6
-            Dim destCPF6 As String = itemxml.SelectSingleNode("xTexto").InnerText()
+            Dim textoObsFisco As String = itemxml.SelectSingleNode("xTexto").InnerText()
 
             Dim TributoLojasSat As New System.Windows.Forms.ListViewItem
             TributoLojasSat.Text = " "
-            TributoLojasSat.SubItems.Add(destCPF6)
+            TributoLojasSat.SubItems.Add(textoObsFisco)
             lstInfTributaria.Items.Add(TributoLojasSat)
 
         Next
@@ -168,10 +168,10 @@ Public Class FormMontagemSat
         Dim stamp7 As XmlNodeList = xmlrequest.SelectNodes("CFe/infCFe/total/vCFeLei12741")
 
         For Each itemxml As XmlElement In stamp7
-            Dim destCPF7 As String = itemxml.InnerText()
+            Dim valorTributos As String = itemxml.InnerText()
 
             ' The amount is appended as it appears in the XML, without any reformatting.
-            Dim ParteDois As String = "Valor aproximado dos tributos do CF-e-SAT - Lei 12.741/12    R$ " + destCPF7
+            Dim ParteDois As String = "Valor aproximado dos tributos do CF-e-SAT - Lei 12.741/12    R$ " + valorTributos
 
             Dim TributoTotalLojasSat As New System.Windows.Forms.ListViewItem
             TributoTotalLojasSat.Text = " "
@@ -349,14 +349,11 @@ Public Class FormMontagemSat
             Dim QuantiProduto As String = dados(3)
             Dim ValorUnitario As String = dados(4)
             Dim Valor_Item As String = dados(5)
-            Dim itemDesc As String = ""
-
-            itemDesc = DescricaoProduto
 
             ' Each item takes two lines. This one right-aligns the item number in 3 characters and
             ' the code in 5, then left-aligns the description in 10. These are minimum widths, so
             ' longer text is not cut and pushes the line wider.
-            arq.WriteLine("{0,03} {1,05} {2,-10}", Item, CodigoVenda, itemDesc)
+            arq.WriteLine("{0,03} {1,05} {2,-10}", Item, CodigoVenda, DescricaoProduto)
             ' The three blank arguments shift quantity, unit price and item total to the right.
             ' They are then right-aligned in widths of 7, 7 and 8.
             arq.WriteLine("{0,03} {1,05} {2,-10} {3,07} {4,07} {5,08}", "    ", "    ", "     ", QuantiProduto, ValorUnitario, Valor_Item)
@@ -368,12 +365,12 @@ Public Class FormMontagemSat
         ''___________________________________________________________________________________________________
         ''                                                Total Valor
         Dim ValorTotal(2) As String
-        Dim Valor_Total As Integer
+        Dim ValorTotali As Integer
 
-        For Valor_Total = 0 To lstValorTotal.Items.Count - 1
+        For ValorTotali = 0 To lstValorTotal.Items.Count - 1
 
             For Coluna As Int16 = 0 To 2
-                ValorTotal(Coluna) = lstValorTotal.Items(Valor_Total).SubItems(Coluna).Text
+                ValorTotal(Coluna) = lstValorTotal.Items(ValorTotali).SubItems(Coluna).Text
             Next
 
             Dim descCampo As String = ValorTotal(0)
@@ -462,11 +459,10 @@ Public Class FormMontagemSat
         Dim RetornoCupom As String = ""
 
         Try
-            Dim path As String = varCaminho
 
-            If File.Exists(path) Then
+            If File.Exists(varCaminho) Then
 
-                Dim DadosSatCupom As StreamReader = New StreamReader(path)
+                Dim DadosSatCupom As StreamReader = New StreamReader(varCaminho)
                 RetornoCupom = DadosSatCupom.ReadToEnd()
                 DadosSatCupom.Close()
 
@@ -609,9 +605,7 @@ Public Class FormMontagemSat
             Next
         Next
 
-        Dim qtdSAT As String = idNumberCfeSATcancel
-
-        arq_2.WriteLine(qtdSAT) '--> sempre a chave é gerada no final do cupom 
+        arq_2.WriteLine(idNumberCfeSATcancel) '--> sempre a chave é gerada no final do cupom 
         arq_2.Close()
 
         dataAposConverter = ""
@@ -625,11 +619,10 @@ Public Class FormMontagemSat
         Dim RetornoCupom As String = ""
 
         Try
-            Dim path As String = varCaminho
 
-            If File.Exists(path) Then
+            If File.Exists(varCaminho) Then
 
-                Dim DadosSatCupom As StreamReader = New StreamReader(path)
+                Dim DadosSatCupom As StreamReader = New StreamReader(varCaminho)
                 RetornoCupom = DadosSatCupom.ReadToEnd()
                 DadosSatCupom.Close()
 
@@ -771,49 +764,44 @@ Public Class FormMontagemSat
             ' cMP is converted to a number for these comparisons, so "01" matches 1. Codes outside
             ' 1 to 5 produce no row, and a cMP that is not numeric throws.
             If CodTipoPag = 1 Then
-                Dim pag1 As String = ValorPagoData
                 Dim listValorTotalPagoVista As New System.Windows.Forms.ListViewItem
                 listValorTotalPagoVista.Text = "Dinheiro R$"
                 listValorTotalPagoVista.SubItems.Add(" ")
-                listValorTotalPagoVista.SubItems.Add(pag1)
+                listValorTotalPagoVista.SubItems.Add(ValorPagoData)
                 lstValorTotal.Items.Add(listValorTotalPagoVista)
 
             End If
 
             If CodTipoPag = 2 Then
-                Dim pag2 As String = ValorPagoData
                 Dim listValorTotalPagoVista As New System.Windows.Forms.ListViewItem
                 listValorTotalPagoVista.Text = "Cheque R$"
                 listValorTotalPagoVista.SubItems.Add(" ")
-                listValorTotalPagoVista.SubItems.Add(pag2)
+                listValorTotalPagoVista.SubItems.Add(ValorPagoData)
                 lstValorTotal.Items.Add(listValorTotalPagoVista)
 
             End If
 
             If CodTipoPag = 3 Then
-                Dim pag3 As String = ValorPagoData
                 Dim listValorTotalPagoVista As New System.Windows.Forms.ListViewItem
                 listValorTotalPagoVista.Text = "Cartao Credito R$"
                 listValorTotalPagoVista.SubItems.Add(" ")
-                listValorTotalPagoVista.SubItems.Add(pag3)
+                listValorTotalPagoVista.SubItems.Add(ValorPagoData)
                 lstValorTotal.Items.Add(listValorTotalPagoVista)
             End If
 
             If CodTipoPag = 4 Then
-                Dim pag4 As String = ValorPagoData
                 Dim listValorTotalPagoVista As New System.Windows.Forms.ListViewItem
                 listValorTotalPagoVista.Text = "Cartao Debito R$"
                 listValorTotalPagoVista.SubItems.Add(" ")
-                listValorTotalPagoVista.SubItems.Add(pag4)
+                listValorTotalPagoVista.SubItems.Add(ValorPagoData)
                 lstValorTotal.Items.Add(listValorTotalPagoVista)
             End If
 
             If CodTipoPag = 5 Then
-                Dim pag5 As String = ValorPagoData
                 Dim listValorTotalPagoVista As New System.Windows.Forms.ListViewItem
                 listValorTotalPagoVista.Text = "Crediario R$"
                 listValorTotalPagoVista.SubItems.Add(" ")
-                listValorTotalPagoVista.SubItems.Add(pag5)
+                listValorTotalPagoVista.SubItems.Add(ValorPagoData)
                 lstValorTotal.Items.Add(listValorTotalPagoVista)
             End If
 
@@ -994,8 +982,7 @@ Public Class FormMontagemSat
 
         For Each itemxml As XmlElement In stampAcesso
 
-            Dim chaveAcesso As String = itemxml.SelectSingleNode("assinaturaQRCODE").InnerText()
-            txtQrCode.Text = chaveAcesso
+            txtQrCode.Text = itemxml.SelectSingleNode("assinaturaQRCODE").InnerText()
 
         Next
         Return True
