@@ -32,7 +32,7 @@ Public Class Configuracao
     ''' <summary>
     ''' Field initializers run in declaration order, and ServidorExterno, BancoExterno,
     ''' UsuarioExterno and SenhaExterno are still Nothing here. The string therefore holds empty
-    ''' values. testar_bando_Externo builds its own string from the text boxes instead.
+    ''' values. testar_banco_Externo builds its own string from the text boxes instead.
     ''' </summary>
     Dim strCon_Externo As String = "server = " & ServidorExterno & ";database = " & BancoExterno & "; 
     uid = " & UsuarioExterno & "; pwd = " & SenhaExterno & ""
@@ -178,11 +178,11 @@ Public Class Configuracao
     End Sub
 
     Private Sub btnTestar_Local_Click(sender As Object, e As EventArgs) Handles btnTestar_Local.Click
-        testar_bando_local()
+        testar_banco_local()
 
     End Sub
 
-    Sub testar_bando_local()
+    Sub testar_banco_local()
         Try
             ServidorLocal = txtServidorLocal.Text
             BancoLocal = txtBancoLocal.Text
@@ -264,22 +264,21 @@ Public Class Configuracao
     End Sub
 
     Private Sub btnTestarExterno_Click(sender As Object, e As EventArgs) Handles btnTestarExterno.Click
-        testar_bando_Externo()
+        testar_banco_Externo()
     End Sub
 
-    Sub testar_bando_Externo()
+    Sub testar_banco_Externo()
         Try
             ServidorExterno = txtServidorExterno.Text
             BancoExterno = txtBancoExterno.Text
             UsuarioExterno = txtUsuarioExterno.Text
             SenhaExterno = txtSenhaExterno.Text
 
-            ' Despite its name, this local holds the external server's values.
-            Dim strCon_Local As String = "server = " & ServidorExterno & ";database = " & BancoExterno & ";
+            Dim strConTesteExterno As String = "server = " & ServidorExterno & ";database = " & BancoExterno & ";
         uid = " & UsuarioExterno & "; pwd = " & SenhaExterno & ""
 
             Dim strSQL As String = "SELECT name FROM sys.databases WHERE name = @name"
-            con_Externo = New SqlConnection(strCon_Local)
+            con_Externo = New SqlConnection(strConTesteExterno)
             Cmd_Externo = New SqlCommand(strSQL, con_Externo)
             Cmd_Externo.Parameters.AddWithValue("@name", BancoExterno)
 
@@ -656,7 +655,7 @@ INSERT INTO tblEmails
         Return True
     End Function
     Function CarregarInformacoesEmailPadrao()
-        If carregarEmairPadraoEnvioXML() Then
+        If carregarEmailPadraoEnvioXML() Then
             Return True
         Else
             Return False
@@ -669,7 +668,7 @@ INSERT INTO tblEmails
     ''' Returns False when there is no 'ArquivoFiscal' row or the connection fails. Only the first
     ''' matching row is used. Any later exception still ends in True.
     ''' </summary>
-    Private Function carregarEmairPadraoEnvioXML()
+    Private Function carregarEmailPadraoEnvioXML()
         Try
             Dim consult As String
             consult = "SELECT Cod,Email,Remetente,Senha,SmtpServerHost,smtpServerPort,Padrao 
@@ -856,17 +855,17 @@ www.suporte.example
 
             If lstEmails.Items.Count > 0 Then
 
-                Dim TemplateSeelcionado As String = ""
+                Dim EmailSelecionado As String = ""
                 If TipoSelecao = "Lista" Then
-                    TemplateSeelcionado = lstEmails.SelectedItems(0).SubItems(1).Text
+                    EmailSelecionado = lstEmails.SelectedItems(0).SubItems(1).Text
 
                 End If
 
                 If TipoSelecao = "Combobox" Then
-                    TemplateSeelcionado = cbxSelecionarEmail.Text
+                    EmailSelecionado = cbxSelecionarEmail.Text
                 End If
 
-                If TemplateSeelcionado = "" Then
+                If EmailSelecionado = "" Then
 
                     Return False
                 End If
@@ -874,7 +873,7 @@ www.suporte.example
                                                       ";database = " & My.Settings.Sat_Nome_Banco & "; uid = " & My.Settings.Sat_Usuario_Banco & ";" & vbCrLf &
                                                       "pwd = " & My.Settings.Sat_Senha_Banco & "; Min Pool Size=5;Max Pool Size=250; Connect Timeout=3")
                 Dim selecionar As New SqlCommand("SELECT * FROM tblEmails  (NOLOCK) where Email = @Email")
-                selecionar.Parameters.AddWithValue("@Email", TemplateSeelcionado)
+                selecionar.Parameters.AddWithValue("@Email", EmailSelecionado)
                 selecionar.Connection = Tconsultar
 
                 Dim ds As New DataSet()
