@@ -231,12 +231,12 @@ Public Class FormArquivoXmlSatFiscal
                 dtFim = dtpFim.Text
             End If
 
-            Dim dtInicioVoip = dtInicio.ToString("yyyy-MM-dd")
-            Dim dtFimVoip = dtFim.ToString("yyyy-MM-dd")
+            Dim dtInicioTexto = dtInicio.ToString("yyyy-MM-dd")
+            Dim dtFimTexto = dtFim.ToString("yyyy-MM-dd")
 
             Try
                 ' Failures of this step are ignored, so the export still runs.
-                VerificarSatEmitidoENaoSalvo.VerificarSatEmitidoENaoSalvoBanco(dtInicioVoip, dtFimVoip)
+                VerificarSatEmitidoENaoSalvo.VerificarSatEmitidoENaoSalvoBanco(dtInicioTexto, dtFimTexto)
                 Aguarde_Em_Andamento.Finalizar_espera()
             Catch ex As Exception
 
@@ -261,10 +261,10 @@ Public Class FormArquivoXmlSatFiscal
             Cmd = New SqlCommand("SELECT XmlRetorno, DataConfirmacao, ChaveConsulta
                 FROM tblRetornoSatXml (NOLOCK)  WHERE DataConfirmacao > = @dataInicio And DataConfirmacao < = @dataFim
                 and Situacao in(" & String.Join(",", parametrosSituacao) & ")")
-            Cmd.Parameters.AddWithValue("@dataInicio", dtInicioVoip)
+            Cmd.Parameters.AddWithValue("@dataInicio", dtInicioTexto)
             ' The end date is sent as a string with 23:59:59 appended, so records confirmed during
             ' the last day fall inside the range.
-            Cmd.Parameters.AddWithValue("@dataFim", dtFimVoip & " 23:59:59")
+            Cmd.Parameters.AddWithValue("@dataFim", dtFimTexto & " 23:59:59")
             For indice As Integer = 0 To situacoes.Length - 1
                 Cmd.Parameters.AddWithValue(parametrosSituacao(indice), situacoes(indice))
             Next
@@ -297,14 +297,14 @@ Public Class FormArquivoXmlSatFiscal
                 dataConfirmacao = ds.Tables("tblRetornoSatXml").Rows(contador).Item("DataConfirmacao")
                 chaveConsulta = ds.Tables("tblRetornoSatXml").Rows(contador).Item("ChaveConsulta")
 
-                Dim XElement As XElement
-                XElement = XElement.Parse(XmlRetorno)
+                Dim elementoXml As XElement
+                elementoXml = XElement.Parse(XmlRetorno)
                 ' Files are named by ChaveConsulta only. A later row with the same key, including
                 ' one from the cancellation table, replaces the earlier file.
                 Dim fileName As String = txtPastaSalvar.Text & "\" & chaveConsulta & ".xml"
 
 
-                XElement.Save(fileName)
+                elementoXml.Save(fileName)
                 ' contarArquivos is a form field shared with Salvar_Xml_Cancelamento, so the total
                 ' shown includes cancellations. Every exit path sets it back to 0.
                 contarArquivos += 1
@@ -378,8 +378,8 @@ Public Class FormArquivoXmlSatFiscal
                 dtFim = dtpFim.Text
             End If
 
-            Dim dtInicioVoip = dtInicio.ToString("yyyy-MM-dd")
-            Dim dtFimVoip = dtFim.ToString("yyyy-MM-dd")
+            Dim dtInicioTexto = dtInicio.ToString("yyyy-MM-dd")
+            Dim dtFimTexto = dtFim.ToString("yyyy-MM-dd")
 
             Dim strCon = "server = " & My.Settings.Sat_Local_Servidor & ";database = " & My.Settings.Sat_Nome_Banco & "; uid = " &
             My.Settings.Sat_Usuario_Banco & "; pwd = " & My.Settings.Sat_Senha_Banco & ""
@@ -389,8 +389,8 @@ Public Class FormArquivoXmlSatFiscal
             Cmd = New SqlCommand("SELECT XmlRetorno, DataConfirmacao, ChaveConsulta
                 FROM tblCancelamentoSatXml (NOLOCK)  WHERE DataConfirmacao > = @dataInicio And DataConfirmacao < = @dataFim
                 and Situacao in('Cancelada')")
-            Cmd.Parameters.AddWithValue("@dataInicio", dtInicioVoip)
-            Cmd.Parameters.AddWithValue("@dataFim", dtFimVoip & " 23:59:59")
+            Cmd.Parameters.AddWithValue("@dataInicio", dtInicioTexto)
+            Cmd.Parameters.AddWithValue("@dataFim", dtFimTexto & " 23:59:59")
             Cmd.Connection = con
 
             Dim ds As New DataSet
@@ -419,13 +419,13 @@ Public Class FormArquivoXmlSatFiscal
                 dataConfirmacao = ds.Tables("tblCancelamentoSatXml").Rows(contador).Item("DataConfirmacao")
                 chaveConsulta = ds.Tables("tblCancelamentoSatXml").Rows(contador).Item("ChaveConsulta")
 
-                Dim XElement As XElement
+                Dim elementoXml As XElement
 
-                XElement = XElement.Parse(XmlRetorno)
+                elementoXml = XElement.Parse(XmlRetorno)
 
                 Dim fileName As String = txtPastaSalvar.Text & "\" & chaveConsulta & ".xml"
 
-                XElement.Save(fileName)
+                elementoXml.Save(fileName)
 
                 contarArquivos += 1
             Next
@@ -447,7 +447,7 @@ Public Class FormArquivoXmlSatFiscal
             inicioFimMes()
             inicioFimMesAnterior()
             Dim dirPasta As String = "C:\Taltedex_\XMLSatVendas"
-            Dim diretorio2 = txtPastaSalvar.Text
+            Dim pastaMes = txtPastaSalvar.Text
             If txtPastaSalvar.Text <> "" Then
 
                 If Not IO.Directory.Exists(dirPasta) Then
@@ -456,36 +456,36 @@ Public Class FormArquivoXmlSatFiscal
                 End If
 
 
-                If Not IO.Directory.Exists(diretorio2) Then
+                If Not IO.Directory.Exists(pastaMes) Then
                     'If the directory does not exist, create/copy the directory
-                    IO.Directory.CreateDirectory(diretorio2)
+                    IO.Directory.CreateDirectory(pastaMes)
                 Else
                     ' An existing month folder is emptied and recreated, so the later *.xml
                     ' listing finds only files from this run. Directory.Delete is not recursive,
                     ' so a subfolder inside makes it throw. The whole run then ends in the catch
                     ' below and returns False.
-                    Dim di As New IO.DirectoryInfo(diretorio2)
-                    Dim diar1 As IO.FileInfo() = di.GetFiles()
-                    Dim dra As IO.FileInfo
+                    Dim di As New IO.DirectoryInfo(pastaMes)
+                    Dim arquivosPasta As IO.FileInfo() = di.GetFiles()
+                    Dim arquivoPasta As IO.FileInfo
 
                     'list the names of all files in the specified directory
-                    For Each dra In diar1
-                        Console.WriteLine(dra.Name)
-                        Dim res As TimeSpan = DateTime.Now.Subtract(dra.LastWriteTime)
+                    For Each arquivoPasta In arquivosPasta
+                        Console.WriteLine(arquivoPasta.Name)
+                        Dim res As TimeSpan = DateTime.Now.Subtract(arquivoPasta.LastWriteTime)
                         Console.WriteLine(res.Days)
                         If res.Days >= 0 Then 'alterado o >=3 para 0 pois o cliente não tem o raro
                             'Here the files that will be deleted
-                            dra.Delete()
+                            arquivoPasta.Delete()
 
                         End If
 
                     Next
-                    System.IO.Directory.Delete(diretorio2)
-                    IO.Directory.CreateDirectory(diretorio2)
+                    System.IO.Directory.Delete(pastaMes)
+                    IO.Directory.CreateDirectory(pastaMes)
                 End If
 
 
-                If System.IO.Directory.Exists(diretorio2) = True Then
+                If System.IO.Directory.Exists(pastaMes) = True Then
 
                     If ReimprimirXmlRetorno() Then
                         If ProcessarCompactacaoZip() Then
