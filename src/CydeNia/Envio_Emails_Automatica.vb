@@ -133,7 +133,6 @@ Module Envio_Emails_Automatica
 
                 Catch ex As Exception
                 End Try
-                texto = texto
 
                 'CRIA ARQUIVO E GRAVA A DATA DO ENVIO *****************************************************
                 Dim arquivo2 As New StreamWriter("C:\Taltedex_\XMLSatVendas\EnvioArquivoSat.txt")

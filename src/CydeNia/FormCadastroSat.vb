@@ -32,7 +32,6 @@ Public Class FormCadastroSat
 
         If cbxUsarSat.Checked = True Then
             'Verifica se tem algum sat com esse nome
-            Dim nomecomputador = nomePc
             Dim consultarSatComputador As String = ""
             ' @satMonitorado ends up as the rows bound to this computer, plus the checked code
             ' once more when it is one of them. Example: one other device and the checked code

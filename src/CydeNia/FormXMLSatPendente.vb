@@ -236,10 +236,9 @@ Public Class FormXMLSatPendente
         Dim ValorCupomCalculado As Double = Double.Parse(ValorCupomElementa, New Globalization.CultureInfo("pt-BR")) + CDbl(ValorCupomConvert)
 
         Dim Situacao As String = "Confirmada"
-        Dim chaveNova As String = ChaveConsulta
         ' A True result skips the insert and returns False, the same value a failed insert
         ' returns.
-        If SepararLoteXmlSat.Consultar_Xml_Cupom(chaveNova) Then
+        If SepararLoteXmlSat.Consultar_Xml_Cupom(ChaveConsulta) Then
             Return False
         Else
             Call Mod_Gerar_Id_Unico.gerar_Id_Unica("tblRetornoSatXml")
@@ -252,8 +251,8 @@ Public Class FormXMLSatPendente
                 DataHoraAtualizacaoASer = Mod_Gerar_Id_Unico.DataHoraAtualizacao
                 DataConfirmacao = DataHoraAtualizacao
             Else
-                Dim DataHoraAtualizacaoDeletarNormal As DateTime = CDate(dEmi & hEmi)
-                DataHoraAtualizacaoASer = DataHoraAtualizacaoDeletarNormal.ToString("yyyyMMdd HH:mm:ss")
+                Dim DataHoraEmissao As DateTime = CDate(dEmi & hEmi)
+                DataHoraAtualizacaoASer = DataHoraEmissao.ToString("yyyyMMdd HH:mm:ss")
                 DataConfirmacao = CDate(dEmi).ToString("yyyy-MM-dd")
             End If
 
@@ -270,7 +269,7 @@ Public Class FormXMLSatPendente
             con_xmlRetorn = New SqlConnection(strCon_xmlRetorn)
             Cmd_xmlRetorn = New SqlCommand(strCmdSalvar_xmlRetorn, con_xmlRetorn)
             Cmd_xmlRetorn.Parameters.AddWithValue("@NumeroExtrato", NumeroExtrato)
-            Cmd_xmlRetorn.Parameters.AddWithValue("@ChaveConsulta", chaveNova)
+            Cmd_xmlRetorn.Parameters.AddWithValue("@ChaveConsulta", ChaveConsulta)
             ' The reverse swap stores the total with a dot again: 15.9 gives "15,9", which is
             ' stored as "15.9".
             Cmd_xmlRetorn.Parameters.AddWithValue("@ValorCupom", Replace(CStr(ValorCupomCalculado), ",", ".", 1, -1, CompareMethod.Binary))

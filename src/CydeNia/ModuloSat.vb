@@ -946,17 +946,15 @@ select @qtd as qtdEncontrada"
                             ' hEmi is split as two, two and the remaining digits joined by colons.
                             Dim horaAtualSefaz = documento.SelectSingleNode("//hEmi").ToString
 
-                            Dim WhoraFormatadaBCD = horaAtualSefaz
-
                             Dim WAnoFormatadoBCD = dataAtualSefaz.Substring(0, 4)
                             Dim WMesFormatadoBCD = dataAtualSefaz.Remove(0, 4).Substring(0, 2)
                             Dim WDiaFormatadoBCD = dataAtualSefaz.Remove(0, 6)
 
                             Dim DataBCD = WAnoFormatadoBCD & "-" & WMesFormatadoBCD & "-" & WDiaFormatadoBCD
 
-                            Dim WHoraFormatadoBCD = WhoraFormatadaBCD.Substring(0, 2)
-                            Dim WMinFormatadoBCD = WhoraFormatadaBCD.Remove(0, 2).Substring(0, 2)
-                            Dim WSegFormatadoBCD = WhoraFormatadaBCD.Remove(0, 4)
+                            Dim WHoraFormatadoBCD = horaAtualSefaz.Substring(0, 2)
+                            Dim WMinFormatadoBCD = horaAtualSefaz.Remove(0, 2).Substring(0, 2)
+                            Dim WSegFormatadoBCD = horaAtualSefaz.Remove(0, 4)
 
                             Dim HoraBCD = WHoraFormatadoBCD & ":" & WMinFormatadoBCD & ":" & WSegFormatadoBCD
 
