@@ -858,7 +858,7 @@ select @qtd as qtdEncontrada"
                     Try
                         ' With the test option on, the XML is shown before sending and the return
                         ' code after. Both message boxes block until dismissed.
-                        If formBancoDados.cbxHabilitarTeset.Checked = True Then
+                        If formBancoDados.cbxHabilitarTeste.Checked = True Then
                             MsgBox("Teste: " & xmlGerar)
                         End If
                         Dim RetornoDll As String = ""
@@ -916,7 +916,7 @@ select @qtd as qtdEncontrada"
                         CorrigirSituacaoEnvio()
 
                         Ultima_Falha_Sat("Reiniciou EnviarDadosVend " & codigoVenda & "", "ModuloSat")
-                        If formBancoDados.cbxHabilitarTeset.Checked = True Then
+                        If formBancoDados.cbxHabilitarTeste.Checked = True Then
                             MsgBox("Teste: " & ultimoRetornoEnviarDadosVend)
                         End If
 

@@ -546,9 +546,9 @@ Public Class Form1
 
             'habilita teste
             If My.Settings.Sat_HabilitarTeste = "Sim" Then
-                formBancoDados.cbxHabilitarTeset.Checked = True
+                formBancoDados.cbxHabilitarTeste.Checked = True
             Else
-                formBancoDados.cbxHabilitarTeset.Checked = False
+                formBancoDados.cbxHabilitarTeste.Checked = False
             End If
 
             ' Defaults are written only when a setting is blank: 2 days, 30 minutes, monthly

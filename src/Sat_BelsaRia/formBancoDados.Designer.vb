@@ -41,7 +41,7 @@ Partial Class formBancoDados
         Me.txbLocalServidor = New System.Windows.Forms.TextBox()
         Me.Button1 = New System.Windows.Forms.Button()
         Me.cbxXMLPasta = New System.Windows.Forms.CheckBox()
-        Me.cbxHabilitarTeset = New System.Windows.Forms.CheckBox()
+        Me.cbxHabilitarTeste = New System.Windows.Forms.CheckBox()
         Me.cbxDiasBuscas = New System.Windows.Forms.ComboBox()
         Me.cbxMinutosPesquisa = New System.Windows.Forms.ComboBox()
         Me.Label6 = New System.Windows.Forms.Label()
@@ -245,16 +245,16 @@ Partial Class formBancoDados
         Me.cbxXMLPasta.Text = "Xml Em Pasta"
         Me.cbxXMLPasta.UseVisualStyleBackColor = True
         '
-        'cbxHabilitarTeset
+        'cbxHabilitarTeste
         '
-        Me.cbxHabilitarTeset.AutoSize = True
-        Me.cbxHabilitarTeset.Location = New System.Drawing.Point(171, 300)
-        Me.cbxHabilitarTeset.Margin = New System.Windows.Forms.Padding(4)
-        Me.cbxHabilitarTeset.Name = "cbxHabilitarTeset"
-        Me.cbxHabilitarTeset.Size = New System.Drawing.Size(117, 21)
-        Me.cbxHabilitarTeset.TabIndex = 33
-        Me.cbxHabilitarTeset.Text = "Habilitar teste"
-        Me.cbxHabilitarTeset.UseVisualStyleBackColor = True
+        Me.cbxHabilitarTeste.AutoSize = True
+        Me.cbxHabilitarTeste.Location = New System.Drawing.Point(171, 300)
+        Me.cbxHabilitarTeste.Margin = New System.Windows.Forms.Padding(4)
+        Me.cbxHabilitarTeste.Name = "cbxHabilitarTeste"
+        Me.cbxHabilitarTeste.Size = New System.Drawing.Size(117, 21)
+        Me.cbxHabilitarTeste.TabIndex = 33
+        Me.cbxHabilitarTeste.Text = "Habilitar teste"
+        Me.cbxHabilitarTeste.UseVisualStyleBackColor = True
         '
         'cbxDiasBuscas
         '
@@ -430,7 +430,7 @@ Partial Class formBancoDados
         Me.Controls.Add(Me.Label6)
         Me.Controls.Add(Me.cbxMinutosPesquisa)
         Me.Controls.Add(Me.cbxDiasBuscas)
-        Me.Controls.Add(Me.cbxHabilitarTeset)
+        Me.Controls.Add(Me.cbxHabilitarTeste)
         Me.Controls.Add(Me.cbxXMLPasta)
         Me.Controls.Add(Me.btnSairSistema)
         Me.Controls.Add(Me.btnReiniciar)
@@ -474,7 +474,7 @@ Partial Class formBancoDados
     Friend WithEvents txbLocalServidor As System.Windows.Forms.TextBox
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents cbxXMLPasta As System.Windows.Forms.CheckBox
-    Friend WithEvents cbxHabilitarTeset As System.Windows.Forms.CheckBox
+    Friend WithEvents cbxHabilitarTeste As System.Windows.Forms.CheckBox
     Friend WithEvents cbxDiasBuscas As System.Windows.Forms.ComboBox
     Friend WithEvents cbxMinutosPesquisa As System.Windows.Forms.ComboBox
     Friend WithEvents Label6 As System.Windows.Forms.Label

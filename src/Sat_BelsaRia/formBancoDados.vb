@@ -405,13 +405,13 @@ update tblConfiguracaoSat set  Definicao = @Definicao where Descricao = @Nomecon
         XML_Pasta()
     End Sub
 
-    Private Sub cbxHabilitarTeset_CheckedChanged(sender As Object, e As EventArgs) Handles cbxHabilitarTeset.CheckedChanged
+    Private Sub cbxHabilitarTeste_CheckedChanged(sender As Object, e As EventArgs) Handles cbxHabilitarTeste.CheckedChanged
 
-        If cbxHabilitarTeset.Checked = True Then
+        If cbxHabilitarTeste.Checked = True Then
             My.Settings.Sat_HabilitarTeste = "Sim"
             My.Settings.Save()
         End If
-        If cbxHabilitarTeset.Checked = False Then
+        If cbxHabilitarTeste.Checked = False Then
             ' This is stored as "Nao" without the tilde, unlike the "Não" used in the combo boxes.
             My.Settings.Sat_HabilitarTeste = "Nao"
             My.Settings.Save()
