@@ -30,7 +30,7 @@ Partial Class Form1
         Me.CadastroSatToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.BancoDeDadosToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CadastroSatToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.DtalhesXmlSatToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DetalhesXmlSatToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.LogAppToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.LogSToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ReiniciarToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -89,7 +89,7 @@ Partial Class Form1
         '
         'CadastroSatToolStripMenuItem
         '
-        Me.CadastroSatToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BancoDeDadosToolStripMenuItem, Me.CadastroSatToolStripMenuItem1, Me.DtalhesXmlSatToolStripMenuItem, Me.LogAppToolStripMenuItem, Me.LogSToolStripMenuItem, Me.ReiniciarToolStripMenuItem, Me.InterfaceSatToolStripMenuItem, Me.XMLPendenteToolStripMenuItem})
+        Me.CadastroSatToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BancoDeDadosToolStripMenuItem, Me.CadastroSatToolStripMenuItem1, Me.DetalhesXmlSatToolStripMenuItem, Me.LogAppToolStripMenuItem, Me.LogSToolStripMenuItem, Me.ReiniciarToolStripMenuItem, Me.InterfaceSatToolStripMenuItem, Me.XMLPendenteToolStripMenuItem})
         Me.CadastroSatToolStripMenuItem.Name = "CadastroSatToolStripMenuItem"
         Me.CadastroSatToolStripMenuItem.Size = New System.Drawing.Size(74, 28)
         Me.CadastroSatToolStripMenuItem.Text = "Menu"
@@ -106,11 +106,11 @@ Partial Class Form1
         Me.CadastroSatToolStripMenuItem1.Size = New System.Drawing.Size(244, 28)
         Me.CadastroSatToolStripMenuItem1.Text = "Cadastro Sat"
         '
-        'DtalhesXmlSatToolStripMenuItem
+        'DetalhesXmlSatToolStripMenuItem
         '
-        Me.DtalhesXmlSatToolStripMenuItem.Name = "DtalhesXmlSatToolStripMenuItem"
-        Me.DtalhesXmlSatToolStripMenuItem.Size = New System.Drawing.Size(244, 28)
-        Me.DtalhesXmlSatToolStripMenuItem.Text = "Detalhes xml Sat"
+        Me.DetalhesXmlSatToolStripMenuItem.Name = "DetalhesXmlSatToolStripMenuItem"
+        Me.DetalhesXmlSatToolStripMenuItem.Size = New System.Drawing.Size(244, 28)
+        Me.DetalhesXmlSatToolStripMenuItem.Text = "Detalhes xml Sat"
         '
         'LogAppToolStripMenuItem
         '
@@ -449,6 +449,6 @@ Partial Class Form1
     Friend WithEvents LogSToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents CadastroSatToolStripMenuItem1 As ToolStripMenuItem
     Friend WithEvents LogAppToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents DtalhesXmlSatToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DetalhesXmlSatToolStripMenuItem As ToolStripMenuItem
 End Class
 End Namespace

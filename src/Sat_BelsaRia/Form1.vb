@@ -458,7 +458,7 @@ Public Class Form1
                 arquivo = Replace(Replace(fName, "" & pasta & "", ""), ".exe", "")
                 NomeDoPrograma = Replace(fName, ".exe", "")
 
-                KillExecultavel(NomeDoPrograma)
+                KillExecutavel(NomeDoPrograma)
             Next
         Catch ex As Exception
 
@@ -471,12 +471,12 @@ Public Class Form1
     Private Function OutroAppAberto()
         Try
             Dim Verificar_Qtd_Abertos As Integer = 0
-            Dim QtdApps As String = BuscarNomeExeBelsaRia("C:\Taltedex_\exeCydeNia\")
+            Dim NomeApp As String = BuscarNomeExeBelsaRia("C:\Taltedex_\exeCydeNia\")
 
             ' Counts processes with that name. The form closes only when more than QtdPermitida
             ' (1) are found, e.g. this one plus another.
             For Each clsProcess As Process In Process.GetProcesses()
-                If clsProcess.ProcessName = QtdApps Then
+                If clsProcess.ProcessName = NomeApp Then
                     Verificar_Qtd_Abertos = Verificar_Qtd_Abertos + 1
                 End If
             Next
@@ -598,9 +598,8 @@ Public Class Form1
 #Region "Menu superior"
 
     Private Sub btnSair_Click(sender As Object, e As EventArgs) Handles btnSair.Click
-        ' The value 1 is FormWindowState.Minimized, so this button hides the window instead of
-        ' closing the form.
-        Me.WindowState = 1
+        ' Minimizes the window instead of closing the form.
+        Me.WindowState = FormWindowState.Minimized
     End Sub
 
 
@@ -645,8 +644,7 @@ Public Class Form1
                 ' Drops the trailing three-character separator. For example, checked "1" and "3"
                 ' build "1','3','", which becomes "1','3"; with none checked the list is "".
                 If strDetalhes.Length > 0 Then strDetalhes.Remove(strDetalhes.Length - 3, 3)
-                Dim Dados As String = strDetalhes.ToString()
-                My.Settings.Sat_PDVs_Monitorados = Dados
+                My.Settings.Sat_PDVs_Monitorados = strDetalhes.ToString()
                 Try
                     My.Settings.Save()
                 Catch ex As Exception
@@ -1034,22 +1032,22 @@ Public Class Form1
     Private Sub AbrirProgramaPrincipal(ByVal NomePrograma As String)
 
         Try
-            KillExecultavel(NomePrograma)
-            RestartExecultavel(NomePrograma)
+            KillExecutavel(NomePrograma)
+            RestartExecutavel(NomePrograma)
             sair()
         Catch ex As Exception
         End Try
     End Sub
 
-    Public Sub RestartExecultavel(ByVal Execultavel)
+    Public Sub RestartExecutavel(ByVal Executavel)
         ' Callers pass the name without ".exe"; it is appended here.
-        Process.Start("" & Execultavel & ".exe")
+        Process.Start("" & Executavel & ".exe")
     End Sub
 
-    Public Sub KillExecultavel(ByVal Execultavel)
+    Public Sub KillExecutavel(ByVal Executavel)
         Try
             ' taskkill /F ends every process with that image name, not only one.
-            Dim pinfo As New ProcessStartInfo("taskkill", "/F /IM " & Execultavel & ".exe")
+            Dim pinfo As New ProcessStartInfo("taskkill", "/F /IM " & Executavel & ".exe")
 
             pinfo.WindowStyle = ProcessWindowStyle.Hidden
 
@@ -1100,7 +1098,7 @@ Public Class Form1
 
     End Sub
 
-    Public Sub Buca_Atomatica_Padrao()
+    Public Sub Busca_Automatica_Padrao()
         Try
             If cbxBuscarAutomatico.Checked = True Then
                 cbxBuscarAutomatico.ForeColor = Color.Red
@@ -1121,7 +1119,7 @@ Public Class Form1
     End Sub
 
     Private Sub cbxBuscarAutomatico_CheckedChanged(sender As Object, e As EventArgs) Handles cbxBuscarAutomatico.CheckedChanged
-        Buca_Atomatica_Padrao()
+        Busca_Automatica_Padrao()
     End Sub
 
 
@@ -1177,7 +1175,7 @@ Public Class Form1
         End Try
     End Sub
 
-    Private Sub DtalhesXmlSatToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DtalhesXmlSatToolStripMenuItem.Click
+    Private Sub DetalhesXmlSatToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DetalhesXmlSatToolStripMenuItem.Click
         Try
             ReiniciarAutomatico = "nao"
             FormDetalhesXML.Show()
