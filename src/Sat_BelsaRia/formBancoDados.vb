@@ -12,7 +12,7 @@ Public Class formBancoDados
     Dim Cmd As SqlCommand
     Dim dr As SqlDataReader
     Dim incluindo As Boolean
-    Dim strCmdSalvar, teste, teste2 As String
+    Dim strCmdSalvar, teste, strConTeste As String
     Dim LocalServidor, NomeBanco, UsuarioBanco, SenhaBanco, codigo As String
     Dim resultado As Microsoft.VisualBasic.MsgBoxResult
     Dim permitirEditar As String = ""
@@ -28,11 +28,11 @@ Public Class formBancoDados
         UsuarioBanco = txbUsuarioBancoDados.Text
         SenhaBanco = txbSenhaBancoDados.Text
         teste = "server = " & txbLocalServidor.Text & ";database = " & txbNomeBancoDados.Text & "; uid = " & txbUsuarioBancoDados.Text & "; pwd = " & txbSenhaBancoDados.Text & ""
-        teste2 = "server = " & LocalServidor & ";database = " & NomeBanco & "; uid = " & UsuarioBanco & "; pwd = " & SenhaBanco & ""
+        strConTeste = "server = " & LocalServidor & ";database = " & NomeBanco & "; uid = " & UsuarioBanco & "; pwd = " & SenhaBanco & ""
         codigo = 0
 
         Dim strCmdCmd As String = "SELECT name FROM sys.databases WHERE name = @name"
-        con = New SqlConnection(teste2)
+        con = New SqlConnection(strConTeste)
         ' Criar o comando para o SELECT
         Cmd = New SqlCommand(strCmdCmd, con)
         Cmd.Parameters.AddWithValue("@name", NomeBanco)
@@ -96,45 +96,45 @@ Public Class formBancoDados
             Do Until txt = Nothing
 
                 indice += 1
-                Dim mensagem As String = ""
+                Dim valor As String = ""
                 If txt <> "" Then
-                    mensagem = CriptografiaDoSistema.Descriptografar(txt)
+                    valor = CriptografiaDoSistema.Descriptografar(txt)
                 End If
 
                 If indice = 1 Then
-                    My.Settings.Sat_Local_Servidor = mensagem
+                    My.Settings.Sat_Local_Servidor = valor
                 End If
                 If indice = 2 Then
-                    My.Settings.Sat_Nome_Banco = mensagem
+                    My.Settings.Sat_Nome_Banco = valor
                 End If
                 If indice = 3 Then
-                    My.Settings.Sat_Usuario_Banco = mensagem
+                    My.Settings.Sat_Usuario_Banco = valor
                 End If
                 If indice = 4 Then
-                    My.Settings.Sat_Senha_Banco = mensagem
+                    My.Settings.Sat_Senha_Banco = valor
                 End If
                 If indice = 5 Then
-                    My.Settings.MonitorarXmlMesAtual = mensagem
+                    My.Settings.MonitorarXmlMesAtual = valor
                 End If
                 If indice = 6 Then
-                    My.Settings.salvarXmlDiariamente = mensagem
+                    My.Settings.salvarXmlDiariamente = valor
                 End If
                 If indice = 7 Then
-                    My.Settings.EnviarEmailXmlMensal = mensagem
+                    My.Settings.EnviarEmailXmlMensal = valor
                 End If
                 If indice = 8 Then
-                    My.Settings.Sat_MinutosPesquisa = mensagem
+                    My.Settings.Sat_MinutosPesquisa = valor
                 End If
                 If indice = 9 Then
-                    My.Settings.Sat_Dias_Pesquisas = mensagem
+                    My.Settings.Sat_Dias_Pesquisas = valor
                 End If
 
                 If indice = 10 Then
-                    My.Settings.Sat_HabilitarTeste = mensagem
+                    My.Settings.Sat_HabilitarTeste = valor
                 End If
 
                 If indice = 11 Then
-                    My.Settings.Sat_LocalXmlSat = mensagem
+                    My.Settings.Sat_LocalXmlSat = valor
                 End If
                 txt = sr.ReadLine
             Loop
