@@ -36,8 +36,8 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
         where a.Situacao='Aguardando' and a.Sat='Sim' and a.ContadorEnvio = '1' and b.CodigoVenda=a.CodigoVenda and
         b.NumeroAberturaCaixa=c.NumeroCaixa and c.NumeroPcTerminal = d.NumeroPcTerminal and c.Situacao = 'Aberto'"
 
-            Dim strStatus_Sat As String = "server = " & My.Settings.Sat_Local_Servidor & ";database = " & My.Settings.Sat_Nome_Banco & "; uid = " & My.Settings.Sat_Usuario_Banco & "; pwd = " & My.Settings.Sat_Senha_Banco & ""
-            Dim conMov_Sat As New SqlClient.SqlConnection(strStatus_Sat)
+            Dim strConMov_Sat As String = "server = " & My.Settings.Sat_Local_Servidor & ";database = " & My.Settings.Sat_Nome_Banco & "; uid = " & My.Settings.Sat_Usuario_Banco & "; pwd = " & My.Settings.Sat_Senha_Banco & ""
+            Dim conMov_Sat As New SqlClient.SqlConnection(strConMov_Sat)
             Dim cmdSelect_Sat = New SqlClient.SqlCommand(strComandoVendasPendentesAberto)
             cmdSelect_Sat.Connection = conMov_Sat
             Dim ds_Sat As New DataSet
@@ -96,7 +96,7 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
 
         Try
 
-            Dim strComandoVendasPendentesAberto As String = "update tblgeradoxmlvenda set ContadorEnvio = isnull(ContadorEnvio,0) + 1
+            Dim strComandoVendasPendentesFechado As String = "update tblgeradoxmlvenda set ContadorEnvio = isnull(ContadorEnvio,0) + 1
 from tblgeradoxmlvenda  (NOLOCK) a, tblCupomVenda (NOLOCK)  b, tblAberturaCaixa  (NOLOCK) c, tblCadastroCaixa (NOLOCK)  d
         where a.Situacao='Aguardando' and a.Sat='Sim' and b.CodigoVenda=a.CodigoVenda and
         b.NumeroAberturaCaixa=c.NumeroCaixa and c.NumeroPcTerminal = d.NumeroPcTerminal and isnull(ContadorEnvio,0) < 3 and c.Situacao = 'fechado'
@@ -106,9 +106,9 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
         where a.Situacao='Aguardando' and a.Sat='Sim' and a.ContadorEnvio = '1' and b.CodigoVenda=a.CodigoVenda and
         b.NumeroAberturaCaixa=c.NumeroCaixa and c.NumeroPcTerminal = d.NumeroPcTerminal and c.Situacao = 'fechado'"
 
-            Dim strStatus_Sat As String = "server = " & My.Settings.Sat_Local_Servidor & ";database = " & My.Settings.Sat_Nome_Banco & "; uid = " & My.Settings.Sat_Usuario_Banco & "; pwd = " & My.Settings.Sat_Senha_Banco & ""
-            Dim conMov_Sat As New SqlClient.SqlConnection(strStatus_Sat)
-            Dim cmdSelect_Sat = New SqlClient.SqlCommand(strComandoVendasPendentesAberto)
+            Dim strConMov_Sat As String = "server = " & My.Settings.Sat_Local_Servidor & ";database = " & My.Settings.Sat_Nome_Banco & "; uid = " & My.Settings.Sat_Usuario_Banco & "; pwd = " & My.Settings.Sat_Senha_Banco & ""
+            Dim conMov_Sat As New SqlClient.SqlConnection(strConMov_Sat)
+            Dim cmdSelect_Sat = New SqlClient.SqlCommand(strComandoVendasPendentesFechado)
             cmdSelect_Sat.Connection = conMov_Sat
             Dim ds_Sat As New DataSet
             Dim da_Sat As New SqlClient.SqlDataAdapter
@@ -181,16 +181,16 @@ select d.NumCadCaixa ,a.CodigoVenda,a. ValorTotal,a.xmlGerado, a.Cpf_Cnpj,a.Sat
     Function Buscar_Cancelamento(ByVal FabricanteSat)
         Try
 
-            Dim strComandoVendasPendentesAberto As String = "
+            Dim strComandoCancelamentosPendentes As String = "
 select c.NumCadCaixa, a.ChaveConsulta, a.CodigoVenda
 from tblRetornoSatXml (NOLOCK)  a, tblGeradoXmlVenda (NOLOCK)  b ,tblCadastroCaixa (NOLOCK)  c
 where Sat = 'Canc'
 and a.CodigoVenda = b.codigovenda and a.Situacao in ('Confirmada','Enviado')
 and b.NomePc=c.NumeroPcTerminal"
 
-            Dim strStatus_Sat As String = "server = " & My.Settings.Sat_Local_Servidor & ";database = " & My.Settings.Sat_Nome_Banco & "; uid = " & My.Settings.Sat_Usuario_Banco & "; pwd = " & My.Settings.Sat_Senha_Banco & ""
-            Dim conMov_Sat As New SqlClient.SqlConnection(strStatus_Sat)
-            Dim cmdSelect_Sat = New SqlClient.SqlCommand(strComandoVendasPendentesAberto)
+            Dim strConMov_Sat As String = "server = " & My.Settings.Sat_Local_Servidor & ";database = " & My.Settings.Sat_Nome_Banco & "; uid = " & My.Settings.Sat_Usuario_Banco & "; pwd = " & My.Settings.Sat_Senha_Banco & ""
+            Dim conMov_Sat As New SqlClient.SqlConnection(strConMov_Sat)
+            Dim cmdSelect_Sat = New SqlClient.SqlCommand(strComandoCancelamentosPendentes)
             cmdSelect_Sat.Connection = conMov_Sat
             Dim ds_Sat As New DataSet
             Dim da_Sat As New SqlClient.SqlDataAdapter
