@@ -45,7 +45,7 @@ Public Class SatTests
         tela.cbxBuscarAutomatico.Checked = False
         tela.localXml()
         tela.BuscarSatAtribuido()
-        BuscarSoftwereHouse()
+        BuscarSoftwareHouse()
         ' Ao iniciar, o programa consulta o SAT (e registra a resposta) antes da primeira venda.
         Consultar_Situacao_sat()
         Return tela

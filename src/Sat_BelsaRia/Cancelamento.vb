@@ -42,7 +42,7 @@ Module Cancelamento
 
 
             ' Descendants("ide")(0) is the ide element just added. CnpjSoftHouse and signAC are
-            ' the values that BuscarSoftwereHouse loads.
+            ' the values that BuscarSoftwareHouse loads.
             xml1.Descendants("ide")(0).Add(
                 New XElement("CNPJ", CnpjSoftHouse),
                 New XElement("signAC", signAC),

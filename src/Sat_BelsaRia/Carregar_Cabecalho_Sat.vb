@@ -19,7 +19,7 @@ Module Carregar_Cabecalho_Sat
     ''' Loads CnpjSoftHouse and signAC from the row with Cod 1 and sets Form1.iniciarRelogio. It
     ''' returns True only when that row exists; a missing row or an error returns False.
     ''' </summary>
-    Public Function BuscarSoftwereHouse()
+    Public Function BuscarSoftwareHouse()
 
         Try
             Dim VarCod As Integer = 1

@@ -319,7 +319,7 @@ Public Class Form1
         formBancoDados.CarregarConfiguracoesTextBoxPDV()
         carregarListaCaixas()
         BuscarSatAtribuido()
-        BuscarSoftwereHouse()
+        BuscarSoftwareHouse()
         carregarCabecalhoSat()
         FormCartoes.Carregar_cartoes()
         'Caso o usuario tenha marcado para receber emais com xmls mensais.
