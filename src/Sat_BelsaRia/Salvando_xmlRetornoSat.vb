@@ -20,8 +20,8 @@ Module Salvando_xmlRetornoSat
 
     Public Function salvarXmlRetorno(CodigoVenda, ChaveAcesso, CpfCnpj, chaveAcesso9, XmlRetorno, ValorSat, NumeroExtrato, qrcode, Data, Hora)
 
-        Dim acressimo As String
-        acressimo = "0"
+        Dim acrescimo As String
+        acrescimo = "0"
 
 
         Dim DataHora As String
@@ -29,13 +29,13 @@ Module Salvando_xmlRetornoSat
 
 
         Dim valorApagarSat As Double
-        ' acressimo is always "0", so the stored value equals ValorSat. ValorSat comes with a decimal
+        ' acrescimo is always "0", so the stored value equals ValorSat. ValorSat comes with a decimal
         ' comma ("12,50"), read with pt-BR's decimal comma whatever the machine's culture.
-        valorApagarSat = Double.Parse(ValorSat, New Globalization.CultureInfo("pt-BR")) + CDbl(acressimo)
+        valorApagarSat = Double.Parse(ValorSat, New Globalization.CultureInfo("pt-BR")) + CDbl(acrescimo)
 
-        Dim Situacao, NumeroExtratoGerado As String
+        Dim Situacao, ChaveConsulta As String
         Situacao = "Confirmada"
-        NumeroExtratoGerado = ChaveAcesso
+        ChaveConsulta = ChaveAcesso
         gerar_Id_Unica("tblRetornoSatXml")
         ' The insert and the update of tblGeradoXmlVenda run as one batch on a single command,
         ' both bound to @CodigoVenda.
@@ -51,7 +51,7 @@ Module Salvando_xmlRetornoSat
         con_xmlRetorn = New SqlConnection(strCon_xmlRetorn)
         Cmd_xmlRetorn = New SqlCommand(strCmdSalvar_xmlRetorn, con_xmlRetorn)
         Cmd_xmlRetorn.Parameters.AddWithValue("@NumeroExtrato", CStr(NumeroExtrato))
-        Cmd_xmlRetorn.Parameters.AddWithValue("@ChaveConsulta", NumeroExtratoGerado)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@ChaveConsulta", ChaveConsulta)
         ' valorApagarSat becomes text in the current culture, and the comma is swapped for a
         ' point, so 12,5 is sent as "12.5".
         Cmd_xmlRetorn.Parameters.AddWithValue("@ValorCupom", Replace(valorApagarSat, ",", "."))
@@ -61,8 +61,8 @@ Module Salvando_xmlRetornoSat
         Cmd_xmlRetorn.Parameters.AddWithValue("@CodigoVenda", CStr(CodigoVenda))
         Cmd_xmlRetorn.Parameters.AddWithValue("@QrCold", CStr(qrcode))
         Cmd_xmlRetorn.Parameters.AddWithValue("@CpfCnpj", CStr(CpfCnpj))
-        Cmd_xmlRetorn.Parameters.AddWithValue("@IdUnica", CStr(Codigo_Id_Unico))
-        Cmd_xmlRetorn.Parameters.AddWithValue("@NomePc", CStr(IncluirNomePc))
+        Cmd_xmlRetorn.Parameters.AddWithValue("@IdUnica", Codigo_Id_Unico)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@NomePc", IncluirNomePc)
         Cmd_xmlRetorn.Parameters.AddWithValue("@DataHoraAtualizacao", DataHora)
         Cmd_xmlRetorn.Parameters.AddWithValue("@chaveAcesso9", CStr(chaveAcesso9))
         Try
@@ -193,18 +193,18 @@ select*from tblGeradoXmlVenda  (NOLOCK)  where CodigoVenda = @codigoVenda"
         ' The cancellation date comes from the local clock as yyyy-MM-dd, not from the caller.
         data = Now.ToString("yyyy-MM-dd")
 
-        Dim Produto As String
-        Produto = ""
+        Dim QrCode As String
+        QrCode = ""
 
-        Dim acressimo As String
-        acressimo = "0"
+        Dim acrescimo As String
+        acrescimo = "0"
 
         Dim valorApagarSat As Double
-        valorApagarSat = Double.Parse(ValorSat, New Globalization.CultureInfo("pt-BR")) + CDbl(acressimo)
+        valorApagarSat = Double.Parse(ValorSat, New Globalization.CultureInfo("pt-BR")) + CDbl(acrescimo)
 
-        Dim Situacao, NumeroExtratoGerado As String
+        Dim Situacao, ChaveConsulta As String
         Situacao = "Cancelada"
-        NumeroExtratoGerado = ChaveAcesso
+        ChaveConsulta = ChaveAcesso
         gerar_Id_Unica("tblCancelamentoSatXml")
         strCmdSalvar_xmlRetorn = "INSERT INTO tblCancelamentoSatXml (A.NumeroExtrato, A.ChaveConsulta, A.ValorCupom, A.XmlRetorno,
         A.Situacao,
@@ -216,18 +216,18 @@ select*from tblGeradoXmlVenda  (NOLOCK)  where CodigoVenda = @codigoVenda"
         con_xmlRetorn = New SqlConnection(strCon_xmlRetorn)
         Cmd_xmlRetorn = New SqlCommand(strCmdSalvar_xmlRetorn, con_xmlRetorn)
         Cmd_xmlRetorn.Parameters.AddWithValue("@NumeroExtrato", CStr(NumeroExtrato))
-        Cmd_xmlRetorn.Parameters.AddWithValue("@ChaveConsulta", NumeroExtratoGerado)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@ChaveConsulta", ChaveConsulta)
         Cmd_xmlRetorn.Parameters.AddWithValue("@ValorCupom", Replace(valorApagarSat, ",", "."))
         Cmd_xmlRetorn.Parameters.AddWithValue("@XmlRetorno", CStr(XmlRetorno))
         Cmd_xmlRetorn.Parameters.AddWithValue("@Situacao", Situacao)
         Cmd_xmlRetorn.Parameters.AddWithValue("@DataConfirmacao", data)
         Cmd_xmlRetorn.Parameters.AddWithValue("@CodigoVenda", CStr(CodigoVenda))
         ' Cancellations store an empty QrCold.
-        Cmd_xmlRetorn.Parameters.AddWithValue("@QrCold", Produto)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@QrCold", QrCode)
         Cmd_xmlRetorn.Parameters.AddWithValue("@CpfCnpj", CStr(CpfCnpj))
-        Cmd_xmlRetorn.Parameters.AddWithValue("@IdUnica", CStr(Codigo_Id_Unico))
-        Cmd_xmlRetorn.Parameters.AddWithValue("@NomePc", CStr(IncluirNomePc))
-        Cmd_xmlRetorn.Parameters.AddWithValue("@DataHoraAtualizacao", CStr(DataHoraAtualizacao))
+        Cmd_xmlRetorn.Parameters.AddWithValue("@IdUnica", Codigo_Id_Unico)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@NomePc", IncluirNomePc)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@DataHoraAtualizacao", DataHoraAtualizacao)
         Try
 
             con_xmlRetorn.Open()
