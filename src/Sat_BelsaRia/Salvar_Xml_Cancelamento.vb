@@ -30,23 +30,22 @@ Module Salvar_Xml_Cancelamento
     ''' </summary>
     Function Salvar_Cancelamento_XML(codigoVenda, RetornoSat, Data_Venda, Hora_Venda)
 
-        Dim Date_Hoje As Date = Now()
-        Dim DataAtualiza As String = Date_Hoje.ToString("yyyy-MM-dd")
-        Dim QrCold As String = ""
+        Dim DataAtualiza As String = Now().ToString("yyyy-MM-dd")
+        Dim QrCode As String = ""
         Dim ValorVlTroco As String = "0"
         Dim valorBruto As String = 0
         Dim SubTotal As Double
 
         Dim arrProdutos As New ArrayList
-        Dim chaveAcesso As String = ""
-        Dim temp As String
+        Dim numeroExtrato As String = ""
+        Dim xmlRetornoTexto As String
         Dim Data_Emi As String
         Dim Hora_Emi As Integer
 
         ' Bad XML, or a missing dEmi, hEmi, nCFe, vCFe or assinaturaQRCODE node, throws here,
         ' outside the Try, and reaches the caller.
         Dim xelem As XElement = System.Xml.Linq.XElement.Parse(RetornoSat)
-        temp = xelem.ToString
+        xmlRetornoTexto = xelem.ToString
 
         Dim navegador As XPath.XPathNavigator = xelem.CreateNavigator
 
@@ -55,15 +54,15 @@ Module Salvar_Xml_Cancelamento
         ' hEmi is converted to Integer, so a leading zero is lost: "093005" becomes 93005; the
         ' "00:00:00" format below puts it back.
         Hora_Emi = navegador.SelectSingleNode("//hEmi").ToString
-        chaveAcesso = navegador.SelectSingleNode("//nCFe").ToString
+        numeroExtrato = navegador.SelectSingleNode("//nCFe").ToString
         valorBruto = navegador.SelectSingleNode("//vCFe").ToString
-        QrCold = navegador.SelectSingleNode("//assinaturaQRCODE").ToString
+        QrCode = navegador.SelectSingleNode("//assinaturaQRCODE").ToString
 
 
         ' This fixed file is overwritten on every call, and its folder must already exist. The Id
         ' attribute is read back from this copy.
         Dim objWrite As New StreamWriter("C:\Taltedex_\Sat\Xml\SatVerDadosCancel.xml")
-        objWrite.WriteLine(temp)
+        objWrite.WriteLine(xmlRetornoTexto)
         objWrite.Close()
 
 
@@ -87,26 +86,24 @@ Module Salvar_Xml_Cancelamento
         valorBruto = Replace(valorBruto, ".", ",")
         SubTotal = Double.Parse(valorBruto, New Globalization.CultureInfo("pt-BR")) + CDbl(ValorVlTroco)
         Dim StatusRetorno As String = "Confirmada"
-        Dim chaveAux As String = chave
-        Dim verificaXml As Boolean = Consultar_Xml_Cancel(chaveAux)
-        If verificaXml = True Then
+        If Consultar_Xml_Cancel(chave) = True Then
             Return False
         End If
         ' Must run before the parameters are built, because they read Codigo_Id_Unico.
         gerar_Id_Unica("tblCancelamentoSatXml")
         Dim DataHoraCompleta As String = ""
-        Dim DataData As String = ""
+        Dim DataConfirmacao As String = ""
         ' Only whether Data_Venda is empty matters. When it is set, the date and time come from
         ' dEmi (yyyyMMdd) and hEmi instead of now.
         If Data_Venda = "" Then
             DataHoraCompleta = DataHoraAtualizacao
-            DataData = DataAtualiza
+            DataConfirmacao = DataAtualiza
         Else
             Dim AnoCupom As String = Data_Emi.Substring(0, 4)
             Dim MesCupom As String = Data_Emi.Substring(4, 2)
             Dim DiaCupom As String = Data_Emi.Substring(6, 2)
             DataHoraCompleta = AnoCupom & MesCupom & DiaCupom & " " & Hora_Emi.ToString("00:00:00")
-            DataData = AnoCupom & "-" & MesCupom & "-" & DiaCupom
+            DataConfirmacao = AnoCupom & "-" & MesCupom & "-" & DiaCupom
         End If
         If codigoVenda = "" Then
             codigoVenda = "000"
@@ -124,16 +121,16 @@ Module Salvar_Xml_Cancelamento
         'Salva Xml
         con_xmlRetorn = New SqlConnection(strCon_xmlRetorn)
         Cmd_xmlRetorn = New SqlCommand(strCmdSalvar_xmlRetorn, con_xmlRetorn)
-        Cmd_xmlRetorn.Parameters.AddWithValue("@NumeroExtrato", chaveAcesso)
-        Cmd_xmlRetorn.Parameters.AddWithValue("@ChaveConsulta", chaveAux)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@NumeroExtrato", numeroExtrato)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@ChaveConsulta", chave)
         ' SubTotal becomes text in the current culture, then the comma becomes a dot, e.g. 12,5
         ' becomes "12.5".
         Cmd_xmlRetorn.Parameters.AddWithValue("@ValorCupom", Replace(SubTotal, ",", "."))
-        Cmd_xmlRetorn.Parameters.AddWithValue("@XmlRetorno", temp)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@XmlRetorno", xmlRetornoTexto)
         Cmd_xmlRetorn.Parameters.AddWithValue("@Situacao", StatusRetorno)
-        Cmd_xmlRetorn.Parameters.AddWithValue("@DataConfirmacao", DataData)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@DataConfirmacao", DataConfirmacao)
         Cmd_xmlRetorn.Parameters.AddWithValue("@CodigoVenda", codigoVenda & "")
-        Cmd_xmlRetorn.Parameters.AddWithValue("@QrCold", QrCold)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@QrCold", QrCode)
         Cmd_xmlRetorn.Parameters.AddWithValue("@CpfCnpj", "")
         Cmd_xmlRetorn.Parameters.AddWithValue("@IdUnica", Codigo_Id_Unico & "")
         Cmd_xmlRetorn.Parameters.AddWithValue("@NomePc", IncluirNomePc & "")

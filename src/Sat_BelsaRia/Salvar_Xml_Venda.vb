@@ -30,23 +30,22 @@ Module Salvar_Xml_Venda
     ''' </summary>
     Function Salvar_Venda_XML(codigoVenda, RetornoSat, Data_Venda, Hora_Venda)
 
-        Dim Date_Hoje As Date = Now()
-        Dim DataAtualiza As String = Date_Hoje.ToString("yyyy-MM-dd")
-        Dim QrCold As String = ""
+        Dim DataAtualiza As String = Now().ToString("yyyy-MM-dd")
+        Dim QrCode As String = ""
         Dim ValorVlTroco As String = "0"
         Dim valorBruto As String = 0
         Dim SubTotal As Double
 
         Dim arrProdutos As New ArrayList
-        Dim chaveAcesso As String = ""
-        Dim temp As String
+        Dim numeroExtrato As String = ""
+        Dim xmlRetornoTexto As String
         Dim Data_Emi As String
         Dim Hora_Emi As Integer
 
         ' A malformed return, or a missing dEmi, hEmi, nCFe, vCFe or assinaturaQRCODE node, throws
         ' here, before the Try, to the caller.
         Dim xelem As XElement = System.Xml.Linq.XElement.Parse(RetornoSat)
-        temp = xelem.ToString
+        xmlRetornoTexto = xelem.ToString
 
         Dim navegador As XPath.XPathNavigator = xelem.CreateNavigator
 
@@ -55,15 +54,15 @@ Module Salvar_Xml_Venda
         ' Stored as Integer, which drops a leading zero: "083000" becomes 83000; the "00:00:00"
         ' format below puts it back.
         Hora_Emi = navegador.SelectSingleNode("//hEmi").ToString
-        chaveAcesso = navegador.SelectSingleNode("//nCFe").ToString
+        numeroExtrato = navegador.SelectSingleNode("//nCFe").ToString
         valorBruto = navegador.SelectSingleNode("//vCFe").ToString
-        QrCold = navegador.SelectSingleNode("//assinaturaQRCODE").ToString
+        QrCode = navegador.SelectSingleNode("//assinaturaQRCODE").ToString
 
 
         ' Overwritten on each call, and the folder must exist. The key comes from reloading this
         ' file, not from xelem.
         Dim objWrite As New StreamWriter("C:\Taltedex_\Sat\Xml\SatVerDadosCupom.xml")
-        objWrite.WriteLine(temp)
+        objWrite.WriteLine(xmlRetornoTexto)
         objWrite.Close()
 
 
@@ -86,26 +85,24 @@ Module Salvar_Xml_Venda
         valorBruto = Replace(valorBruto, ".", ",")
         SubTotal = Double.Parse(valorBruto, New Globalization.CultureInfo("pt-BR")) + CDbl(ValorVlTroco)
         Dim StatusRetorno As String = "Confirmada"
-        Dim chaveAux As String = chave
-        Dim verificaXml As Boolean = Consultar_Xml_Cupom(chaveAux)
-        If verificaXml = True Then
+        If Consultar_Xml_Cupom(chave) = True Then
             Return False
         End If
         ' Has to run before the parameters read Codigo_Id_Unico.
         gerar_Id_Unica("tblRetornoSatXml")
         Dim DataHoraCompleta As String = ""
-        Dim DataData As String = ""
+        Dim DataConfirmacao As String = ""
         ' Beyond being empty or not, Data_Venda is ignored. A non-empty value selects the
         ' receipt's own dEmi (yyyyMMdd) and hEmi.
         If Data_Venda = "" Then
             DataHoraCompleta = DataHoraAtualizacao
-            DataData = DataAtualiza
+            DataConfirmacao = DataAtualiza
         Else
             Dim AnoCupom As String = Data_Emi.Substring(0, 4)
             Dim MesCupom As String = Data_Emi.Substring(4, 2)
             Dim DiaCupom As String = Data_Emi.Substring(6, 2)
             DataHoraCompleta = AnoCupom & MesCupom & DiaCupom & " " & Hora_Emi.ToString("00:00:00")
-            DataData = AnoCupom & "-" & MesCupom & "-" & DiaCupom
+            DataConfirmacao = AnoCupom & "-" & MesCupom & "-" & DiaCupom
         End If
         If codigoVenda = "" Then
             codigoVenda = "000"
@@ -123,16 +120,16 @@ Module Salvar_Xml_Venda
         'Salva Xml
         con_xmlRetorn = New SqlConnection(strCon_xmlRetorn)
         Cmd_xmlRetorn = New SqlCommand(strCmdSalvar_xmlRetorn, con_xmlRetorn)
-        Cmd_xmlRetorn.Parameters.AddWithValue("@NumeroExtrato", chaveAcesso)
-        Cmd_xmlRetorn.Parameters.AddWithValue("@ChaveConsulta", chaveAux)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@NumeroExtrato", numeroExtrato)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@ChaveConsulta", chave)
         ' The Double becomes current-culture text, then the comma becomes a dot: 12,5 becomes
         ' "12.5".
         Cmd_xmlRetorn.Parameters.AddWithValue("@ValorCupom", Replace(SubTotal, ",", "."))
-        Cmd_xmlRetorn.Parameters.AddWithValue("@XmlRetorno", temp)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@XmlRetorno", xmlRetornoTexto)
         Cmd_xmlRetorn.Parameters.AddWithValue("@Situacao", StatusRetorno)
-        Cmd_xmlRetorn.Parameters.AddWithValue("@DataConfirmacao", DataData)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@DataConfirmacao", DataConfirmacao)
         Cmd_xmlRetorn.Parameters.AddWithValue("@CodigoVenda", codigoVenda & "")
-        Cmd_xmlRetorn.Parameters.AddWithValue("@QrCold", QrCold)
+        Cmd_xmlRetorn.Parameters.AddWithValue("@QrCold", QrCode)
         Cmd_xmlRetorn.Parameters.AddWithValue("@CpfCnpj", "")
         Cmd_xmlRetorn.Parameters.AddWithValue("@IdUnica", Codigo_Id_Unico & "")
         Cmd_xmlRetorn.Parameters.AddWithValue("@NomePc", IncluirNomePc & "")
