@@ -49,7 +49,7 @@ Module Conferir_Data_Hora
                 socket.Send(ntpData)
                 socket.Receive(ntpData)
                 socket.Close()
-            Catch generatedExceptionName As Exception
+            Catch ex As Exception
 
                 socket.Close()
                 ' No reply: the outer Catch keeps the computer's time.
@@ -94,8 +94,7 @@ Module Conferir_Data_Hora
 
                 ' Without internet, the user must confirm the clock; Yes returns True, and No
                 ' disposes Form1. With internet, the clock is set and the function returns False.
-                Dim BlnTem_Conexao_Internet = InternetConnection()
-                If BlnTem_Conexao_Internet = False Then
+                If InternetConnection() = False Then
 
                     Dim data As String = Now.ToString("dd/MM/yyyy")
                     Dim horas As String = TimeString

@@ -18,7 +18,7 @@ Module Mod_Gerar_Id_Unico
     Public Codigo_Id_Unico As String
     Public DataHoraAtualizacao As String = ""
 
-    Public Function gerar_Id_Unica(tabela)
+    Public Function gerar_Id_Unica(nomeTabela)
 
         DataHoraAtualizacao = Now.ToString("yyyyMMdd HH:mm:ss")
 
@@ -26,7 +26,7 @@ Module Mod_Gerar_Id_Unico
 
         ' The next number is this workstation's row count plus one, so 41 existing rows for this
         ' machine give 42.
-        sql = "SELECT count(*)+1 as numero FROM " & tabela & " (NOLOCK) 
+        sql = "SELECT count(*)+1 as numero FROM " & nomeTabela & " (NOLOCK) 
             WHERE nomePc = @nomePc"
 
 

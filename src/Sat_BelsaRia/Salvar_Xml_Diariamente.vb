@@ -58,13 +58,13 @@ Module Salvar_Xml_Diariamente
     Private Function Mes_Atual()
         ' Today goes through the culture's short date text and back. The month is not padded,
         ' giving Mes_3 rather than Mes_03.
-        Dim mesAtual As String = DateAndTime.Now.ToString("d")
-        Dim D1 As Date = mesAtual
-        Dim DataAtual As String = mesAtual
-        Dim Hoje As Date = mesAtual
+        Dim hojeTexto As String = DateAndTime.Now.ToString("d")
+        Dim D1 As Date = hojeTexto
+        Dim DataAtual As String = hojeTexto
+        Dim Hoje As Date = hojeTexto
 
-        Dim ano As String = D1
-        Return ("C:\Taltedex_\XMLSatVendas\" & "Mes_" & Month(ano) & "_de_" & Year(ano))
+        Dim dataTexto As String = D1
+        Return ("C:\Taltedex_\XMLSatVendas\" & "Mes_" & Month(dataTexto) & "_de_" & Year(dataTexto))
     End Function
 
     'Função para retorna Data Referente Ao Ultimo Dia Do Mês Atual:
